@@ -17,4 +17,12 @@ Public Class Connessioni
         Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _Percorso & "Mwordata.mdb;Jet OLEDB:Database Password=<DATABASE_PASSWORD>"
     End Function
 
+    ''' <summary>
+    ''' The component catalogue, read by the valve, cylinder and group searches: the same
+    ''' database as DaiConnessioneMetalWork.
+    ''' </summary>
+    Public Shared Function DaiConnessioneCalreVan() As String
+        Return DaiConnessioneMetalWork()
+    End Function
+
 End Class

@@ -2792,7 +2792,7 @@ Riciclo:
         If Not IsDBNull(sString) Then
             While (InStr(sString, c1) <> 0)
                 indice = InStr(sString, c1)
-                sString = Left(sString, indice - 1) & c2 & Mid(sString, indice + 1)
+                sString = Strings.Left(sString, indice - 1) & c2 & Mid(sString, indice + 1)
             End While
         End If
         SostChar = sString

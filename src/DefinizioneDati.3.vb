@@ -349,7 +349,7 @@ Partial Public Class DefinizioneDati
         Dim pic As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(StartupPath + "\schemacilindri.jpg")
         pic.ScaleToFit(100, 100)
         pic.Border = 15
-        pic.BorderColor = iTextSharp.text.Color.YELLOW
+        pic.BorderColor = iTextSharp.text.BaseColor.Yellow
         pic.BorderWidth = 5
 
         ' Placed below the logo on the same page, with a yellow frame 5 points wide.

@@ -346,12 +346,12 @@ Partial Public Class DefinizioneDati
         If ValvolaScaricoRapido = "True" Then RadioButton3.Checked = True
 
         ' se l'alesaggio non e` definito non lo attiva
-        If AlesaggioCilindro <> 0 Then
+        If CylinderSizer.AlesaggioCilindro <> 0 Then
             RadioButton5.Checked = True
             ComboBox1.Visible = True
 
             For NumeroDati = 0 To NumeroDiametri - 1
-                If ComboBox1.Items.Item(NumeroDati) = AlesaggioCilindro Then
+                If ComboBox1.Items.Item(NumeroDati) = CylinderSizer.AlesaggioCilindro Then
                     ComboBox1.SelectedIndex = NumeroDati
                     ComboBox1.Text = ComboBox1.Items.Item(NumeroDati)
                     Exit For
@@ -381,7 +381,7 @@ Partial Public Class DefinizioneDati
         If RadioButton1.Checked Then
             ComboBox1.Visible = False
             CalcoloAlesaggioCilindro = 0
-            AlesaggioCilindro = 0
+            CylinderSizer.AlesaggioCilindro = 0
         Else
             ComboBox1.Visible = True
             CalcoloAlesaggioCilindro = 1
@@ -394,7 +394,7 @@ Partial Public Class DefinizioneDati
         If RadioButton1.Checked Then
             ComboBox1.Visible = False
             CalcoloAlesaggioCilindro = 0
-            AlesaggioCilindro = 0
+            CylinderSizer.AlesaggioCilindro = 0
         Else
             ComboBox1.Visible = True
             CalcoloAlesaggioCilindro = 1

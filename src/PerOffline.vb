@@ -9,6 +9,12 @@ Public Class PerOffline
     Public Shared RigaCilindroscelto1 As Integer
     Public Shared RigaCilindroScelto2 As Integer
     Public Shared RigaCilindroScelto3 As Integer
+    Public Shared RigaPerUno As Integer
+    Public Shared RigaPerDue As Integer
+    Public Shared RigaPerTre As Integer
+    Public Shared RigaPerUnoC As Integer
+    Public Shared RigaPerDueC As Integer
+    Public Shared RigaPerTreC As Integer
     Public Shared StatoProgetto As String
     Public Shared AlesaggioSenzaAmmortizzo As Single
     Public Shared AlesaggioConAmmorizzoPneumatico As Single

@@ -86,15 +86,15 @@ Public Class SelezionaValvola
             Case 1
                 portataV = PortataValvola
                 PressioneV = PressioneInUso
-                MinimoTuboEsterno = Desterno
+                CylinderSizer.MinimoTuboEsterno = CylinderSizer.Desterno
             Case 2
                 portataV = PortataValvolaNa
                 PressioneV = PressioneInUso
-                MinimoTuboEsterno = Desternona
+                CylinderSizer.MinimoTuboEsterno = CylinderSizer.Desternona
             Case 3
                 portataV = PortataValvolaEs
                 PressioneV = PressioneInUso
-                MinimoTuboEsterno = DesternoEs
+                CylinderSizer.MinimoTuboEsterno = CylinderSizer.DesternoEs
         End Select
 
         Label1.Text = DaiLingua(Testo0070, "Portata") & " >="
@@ -163,25 +163,25 @@ Public Class SelezionaValvola
 
         ' The third argument picks which list is extracted: 1 for ComboBox1 up to 4 for ComboBox4,
         ' matching the array passed.
-        EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, MinimoTuboEsterno)
+        EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, CylinderSizer.MinimoTuboEsterno)
         For indice = 1 To NumeroTipov
             ComboBox1.Items.Add(TipoV(indice))
         Next
 
 
-        EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, MinimoTuboEsterno)
+        EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, CylinderSizer.MinimoTuboEsterno)
         For indice = 1 To NumeroSchemaVieV
             ComboBox2.Items.Add(SchemaVieV(indice))
         Next
 
 
-        EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, MinimoTuboEsterno)
+        EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, CylinderSizer.MinimoTuboEsterno)
         For indice = 1 To NumeroSeriediProdottoV
             ComboBox3.Items.Add(SerieDiProdottoV(indice))
         Next
 
 
-        EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, MinimoTuboEsterno)
+        EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, CylinderSizer.MinimoTuboEsterno)
         For indice = 1 To NumeroDenominazioneFunzionaleV
             ' High-flow functional names get " D 10/8" appended. DenominazioneFunzionaleSel then
             ' stores the text with that suffix, so every rebuild must append it the same way or
@@ -220,7 +220,7 @@ Public Class SelezionaValvola
 
             ComboBox1.Items.Clear()
             ComboBox1.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroTipov
                 ComboBox1.Items.Add(TipoV(indice))
             Next
@@ -236,7 +236,7 @@ Public Class SelezionaValvola
 
             ComboBox2.Items.Clear()
             ComboBox2.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroSchemaVieV
                 ComboBox2.Items.Add(SchemaVieV(indice))
             Next
@@ -250,7 +250,7 @@ Public Class SelezionaValvola
 
             ComboBox3.Items.Clear()
             ComboBox3.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroSeriediProdottoV
                 ComboBox3.Items.Add(SerieDiProdottoV(indice))
             Next
@@ -264,7 +264,7 @@ Public Class SelezionaValvola
 
             ComboBox4.Items.Clear()
             ComboBox4.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroDenominazioneFunzionaleV
                 If InStr(UCase(DenominazioneFunzionaleV(indice)), "ALTA PORTATA") > 0 Or InStr(UCase(DenominazioneFunzionaleV(indice)), "HIGH FLOW") Then
                     ComboBox4.Items.Add(DenominazioneFunzionaleV(indice) & " D 10/8")
@@ -296,7 +296,7 @@ Public Class SelezionaValvola
 
             ComboBox1.Items.Clear()
             ComboBox1.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroTipov
                 ComboBox1.Items.Add(TipoV(indice))
             Next
@@ -310,7 +310,7 @@ Public Class SelezionaValvola
 
             ComboBox3.Items.Clear()
             ComboBox3.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroSeriediProdottoV
                 ComboBox3.Items.Add(SerieDiProdottoV(indice))
             Next
@@ -324,7 +324,7 @@ Public Class SelezionaValvola
 
             ComboBox4.Items.Clear()
             ComboBox4.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroDenominazioneFunzionaleV
                 If InStr(UCase(DenominazioneFunzionaleV(indice)), "ALTA PORTATA") > 0 Or InStr(UCase(DenominazioneFunzionaleV(indice)), "HIGH FLOW") Then
                     ComboBox4.Items.Add(DenominazioneFunzionaleV(indice) & " D 10/8")
@@ -356,7 +356,7 @@ Public Class SelezionaValvola
 
             ComboBox1.Items.Clear()
             ComboBox1.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroTipov
                 ComboBox1.Items.Add(TipoV(indice))
             Next
@@ -370,7 +370,7 @@ Public Class SelezionaValvola
 
             ComboBox2.Items.Clear()
             ComboBox2.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroSchemaVieV
                 ComboBox2.Items.Add(SchemaVieV(indice))
             Next
@@ -384,7 +384,7 @@ Public Class SelezionaValvola
 
             ComboBox4.Items.Clear()
             ComboBox4.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(DenominazioneFunzionaleV, NumeroDenominazioneFunzionaleV, 4, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroDenominazioneFunzionaleV
                 If InStr(UCase(DenominazioneFunzionaleV(indice)), "ALTA PORTATA") > 0 Or InStr(UCase(DenominazioneFunzionaleV(indice)), "HIGH FLOW") Then
                     ComboBox4.Items.Add(DenominazioneFunzionaleV(indice) & " D 10/8")
@@ -416,7 +416,7 @@ Public Class SelezionaValvola
 
             ComboBox1.Items.Clear()
             ComboBox1.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(TipoV, NumeroTipov, 1, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroTipov
                 ComboBox1.Items.Add(TipoV(indice))
             Next
@@ -430,7 +430,7 @@ Public Class SelezionaValvola
 
             ComboBox2.Items.Clear()
             ComboBox2.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(SchemaVieV, NumeroSchemaVieV, 2, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroSchemaVieV
                 ComboBox2.Items.Add(SchemaVieV(indice))
             Next
@@ -444,7 +444,7 @@ Public Class SelezionaValvola
 
             ComboBox3.Items.Clear()
             ComboBox3.Items.Add("EasySizer")
-            EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, MinimoTuboEsterno)
+            EstraiPerSelezioneEb80(SerieDiProdottoV, NumeroSeriediProdottoV, 3, CylinderSizer.MinimoTuboEsterno)
             For indice = 1 To NumeroSeriediProdottoV
                 ComboBox3.Items.Add(SerieDiProdottoV(indice))
             Next
@@ -667,14 +667,14 @@ Public Class SelezionaValvola
         If riga > 0 And colonna = 4 Then
             Select Case Tipologia
                 Case 1
-                    CodiceSelezionato = DataGridView1.Item(0, riga).Value
-                    Call StampaSchedaTecnica(CodiceSelezionato)
+                    ValveCatalog.CodiceSelezionato = DataGridView1.Item(0, riga).Value
+                    Call StampaSchedaTecnica(ValveCatalog.CodiceSelezionato)
                 Case 2
-                    CodiceSelezionato = DataGridView1.Item(0, riga).Value
-                    Call StampaSchedaTecnica(CodiceSelezionato)
+                    ValveCatalog.CodiceSelezionato = DataGridView1.Item(0, riga).Value
+                    Call StampaSchedaTecnica(ValveCatalog.CodiceSelezionato)
                 Case 3
-                    CodiceSelezionato = DataGridView1.Item(0, riga).Value
-                    Call StampaSchedaTecnica(CodiceSelezionato)
+                    ValveCatalog.CodiceSelezionato = DataGridView1.Item(0, riga).Value
+                    Call StampaSchedaTecnica(ValveCatalog.CodiceSelezionato)
             End Select
         End If
     End Sub
