@@ -1,0 +1,35 @@
+Public Class FormPrincipaleTests
+
+    Public Sub New()
+        Ambiente.Prepara()
+    End Sub
+
+    <Fact>
+    Public Sub LaLinguaSceltaCambiaITesti()
+        Dim Forma As New FormPrincipale()
+        Forma.Show()
+        Forma.MenuLingua.MenuItems(1).PerformClick()
+        Assert.Equal("Applications", Forma.MenuApplicazioni.Text)
+        Forma.MenuLingua.MenuItems(0).PerformClick()
+        Assert.Equal("Applicazioni", Forma.MenuApplicazioni.Text)
+        Assert.Equal("Pressione", Forma.MenuUnita.MenuItems(2).Text)
+        Forma.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LUnitaSceltaValeAncheAlProssimoAvvio()
+        Dim Forma As New FormPrincipale()
+        Forma.Show()
+        Forma.MenuUnita.MenuItems(2).MenuItems(1).PerformClick()
+        Forma.Close()
+        Unitamisura.AssegnaUnitaStandard()
+        Forma = New FormPrincipale()
+        Forma.Show()
+        File.Delete(Path.Combine(Application.StartupPath, "help", "unimis.txt"))
+        Assert.Equal("psi", DaiUnitaInUso("Pressione"))
+        Assert.True(Forma.MenuUnita.MenuItems(2).MenuItems(1).Checked)
+        Forma.Close()
+        Unitamisura.AssegnaUnitaStandard()
+    End Sub
+
+End Class
