@@ -330,7 +330,7 @@ Public Class SelValore
 
     End Sub
 
-    Private Sub List_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub List_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles List.DoubleClick
         ' riempire struttura dato con la selezione
         Dim index As Integer = -1
         Dim idvalore As Integer = -1
