@@ -21,6 +21,7 @@ Partial Class FormPrincipale
         Me.MainMenu1 = New System.Windows.Forms.MainMenu(Me.components)
         Me.MenuApplicazioni = New System.Windows.Forms.MenuItem()
         Me.MenuAttuatori = New System.Windows.Forms.MenuItem()
+        Me.MenuBooster = New System.Windows.Forms.MenuItem()
         Me.MenuImpostazioni = New System.Windows.Forms.MenuItem()
         Me.MenuLingua = New System.Windows.Forms.MenuItem()
         Me.MenuUnita = New System.Windows.Forms.MenuItem()
@@ -37,13 +38,18 @@ Partial Class FormPrincipale
         'MenuApplicazioni
         '
         Me.MenuApplicazioni.Index = 0
-        Me.MenuApplicazioni.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuAttuatori})
+        Me.MenuApplicazioni.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuAttuatori, Me.MenuBooster})
         Me.MenuApplicazioni.Text = "Applicazioni"
         '
         'MenuAttuatori
         '
         Me.MenuAttuatori.Index = 0
         Me.MenuAttuatori.Text = "Attuatori/Distributori"
+        '
+        'MenuBooster
+        '
+        Me.MenuBooster.Index = 1
+        Me.MenuBooster.Text = "Booster"
         '
         'MenuImpostazioni
         '
@@ -96,6 +102,7 @@ Partial Class FormPrincipale
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents MenuApplicazioni As System.Windows.Forms.MenuItem
     Friend WithEvents MenuAttuatori As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuBooster As System.Windows.Forms.MenuItem
     Friend WithEvents MenuImpostazioni As System.Windows.Forms.MenuItem
     Friend WithEvents MenuLingua As System.Windows.Forms.MenuItem
     Friend WithEvents MenuUnita As System.Windows.Forms.MenuItem

@@ -1,5 +1,3 @@
-Imports System.Globalization
-
 ''' <summary>The booster form (FormBooster) driving BoosterClasse1 and GestFile.</summary>
 Public Class BoosterTests
 
