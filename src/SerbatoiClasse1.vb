@@ -183,7 +183,7 @@ Public Class SerbatoiClasse1
                 Lunghezza = Lunghezza - 1900
             End If
             If Lunghezza >= 2000 And Lunghezza < 2100 Then
-                CodiceSerbatoio = CodiceSerbatoio & "L"
+                CodiceSerbatoio = CodiceSerbatoio & "K"
                 Lunghezza = Lunghezza - 2000
             End If
             If Lunghezza >= 2100 And Lunghezza < 2200 Then
