@@ -1,5 +1,3 @@
-Imports System.Globalization
-
 Public Class SerbatoiTests
 
     ''' <summary>Opens the form in the standard units, or with the unit of one row changed.</summary>
