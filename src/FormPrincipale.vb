@@ -10,7 +10,7 @@ Public Class FormPrincipale
         SeparatoreDecimale = Cultura.NumberDecimalSeparator
         SeparatoreGruppo = Cultura.NumberGroupSeparator
         PerOffline.LeggiUnitaDiMisuraInUso()
-        'PictureBox1.Image = My.Resources.CopertinaEasySizer
+        PictureBox1.Image = My.Resources.CopertinaEasySizer
 
         ' One item a row of Traduci.Lingue, and for each quantity one item a unit it can take.
         MenuLingua.MenuItems.Clear()
