@@ -420,18 +420,21 @@ Partial Class FormGruppi
         '
         'Column1
         '
+        Me.Column1.FillWeight = 70.0!
         Me.Column1.HeaderText = "Gruppo"
         Me.Column1.Name = "Column1"
         Me.Column1.ReadOnly = True
         '
         'Column2
         '
+        Me.Column2.FillWeight = 90.0!
         Me.Column2.HeaderText = "Taglia"
         Me.Column2.Name = "Column2"
         Me.Column2.ReadOnly = True
         '
         'Column3
         '
+        Me.Column3.FillWeight = 140.0!
         Me.Column3.HeaderText = "Diametro interno tubo"
         Me.Column3.Name = "Column3"
         Me.Column3.ReadOnly = True

@@ -369,6 +369,7 @@ Public Class GestFile
 
                 Case Is = UCase("Pressione di linea")
                     Riga = MyStreamReader.ReadLine
+                    Riga = Replace(Riga, ",", SeparatoreDecimale)
                     Riga = Replace(Riga, ".", SeparatoreDecimale)
                     gruppiClasse1.PressioneDiLinea = (CSng(Riga))
 
