@@ -3,10 +3,10 @@
 ' (a type declared in the program wins over System.Data's of the same name). They hand the given
 ' SQL to SQLite through Mono.Data.Sqlite: the database named X.mdb in the connection string's
 ' Data Source is built in memory, once per run, from the SQL text X.sql beside it (the Jet
-' password is ignored). Jet behaviour the program's SQL relies on: TOP n, csng(), "?" parameters
-' bound by position whatever their names, a column that appears more than once named
-' "<table or alias>.<column>", column names looked up ignoring case, and any number of readers
-' open on one connection (each reader holds its rows).
+' password is ignored). Jet behaviour the program's SQL relies on: TOP n, csng(), a number written
+' against a keyword (27AND), "?" parameters bound by position whatever their names, a column that
+' appears more than once named "<table or alias>.<column>", column names looked up ignoring case,
+' and any number of readers open on one connection (each reader holds its rows).
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
@@ -113,9 +113,17 @@ Namespace Global.System.Data.OleDb
             Me.Connection = connection
         End Sub
 
-        ''' <summary>Jet SQL to SQLite: no trailing ";", and SELECT TOP n ... becomes SELECT ... LIMIT n.</summary>
+        ''' <summary>
+        ''' Jet SQL to SQLite: no trailing ";"; SELECT TOP n ... becomes SELECT ... LIMIT n; a number
+        ''' written against a word outside quotes ("ID_ITEM=27AND") is parted from it, as Jet reads it.
+        ''' </summary>
         Private Function TestoSqlite() As String
             Dim Testo As String = CommandText.Trim().TrimEnd(";"c).Trim()
+            Dim Parti As String() = Regex.Split(Testo, "('(?:[^']|'')*')")
+            For i As Integer = 0 To Parti.Length - 1 Step 2
+                Parti(i) = Regex.Replace(Parti(i), "(?<![\w.])(\d+(?:\.\d+)?)(?=[A-Za-z_])(?![eE][+-]?\d)", "$1 ")
+            Next
+            Testo = String.Concat(Parti)
             Dim Top As Match = Regex.Match(Testo, "^SELECT\s+TOP\s+(\d+)\s+", RegexOptions.IgnoreCase)
             If Top.Success Then
                 Testo = "SELECT " & Testo.Substring(Top.Length) & " LIMIT " & Top.Groups(1).Value

@@ -186,9 +186,9 @@ INSERT INTO valvoleeb80 (id,tipo,tipo1,qnom,conduttanza,coeffb,dest1,dest2,dest3
 (1003,'EB 80 5/3 centri chiusi','53CC',350,85,0.28,4,6,0,2.5,4,0);
 
 INSERT INTO conversionetipo1 VALUES
-('52M','5/2','Valvola elettropneumatica su base 5/2 monostabile','Valve electro-pneumatic on base 5/2 single solenoid'),
-('32NC','3/2 NC','Valvola elettropneumatica su base 3/2 normalmente chiusa','Valve electro-pneumatic on base 3/2 normally closed'),
-('53CC','5/3 CC','Valvola elettropneumatica su base 5/3 centri chiusi','Valve electro-pneumatic on base 5/3 closed centres');
+('52M','5/2','Valvola elettropneumatica su base 5/2 monostabile','Valve Electro-pnneumatic on base 5/2 single solenoid'),
+('32NC','3/2 NC','Valvola elettropneumatica su base 3/2 NC normalmente chiusa','Valve Electro-pnneumatic on base 3/2 NC normally closed'),
+('53CC','5/3 CC','Valvola elettropneumatica su base 5/3 CC centri chiusi','Valve Electro-pnneumatic on base 5/3 CC closed centres');
 
 INSERT INTO gruppi VALUES
 ('Modulare','Modulare 1 1/4','FIL',1,0.35,400),
