@@ -213,7 +213,8 @@ INSERT INTO D1I VALUES
 (503,'051003','Lubrificatori serie Modulare',NULL,NULL,NULL,NULL,NULL,NULL),
 (504,'051004','Filtri regolatori serie Modulare',NULL,NULL,NULL,NULL,NULL,NULL),
 (511,'052001','Filtri regolatori serie Compatto',NULL,NULL,NULL,NULL,NULL,NULL),
-(512,'052002','Lubrificatori serie Compatto',NULL,NULL,NULL,NULL,NULL,NULL);
+(512,'052002','Lubrificatori serie Compatto',NULL,NULL,NULL,NULL,NULL,NULL),
+(520,'05100101','Gruppi filtro configurabili serie Modulare','CC','g',NULL,NULL,NULL,NULL);
 INSERT INTO D1E VALUES
 (101,'0101','ISO 15552 cylinders',NULL,NULL,NULL,NULL,NULL,NULL),
 (102,'0102','ISO 6432 mini cylinders',NULL,NULL,NULL,NULL,NULL,NULL),
@@ -226,7 +227,8 @@ INSERT INTO D1E VALUES
 (503,'051003','Modulare series lubricators',NULL,NULL,NULL,NULL,NULL,NULL),
 (504,'051004','Modulare series filter regulators',NULL,NULL,NULL,NULL,NULL,NULL),
 (511,'052001','Compatto series filter regulators',NULL,NULL,NULL,NULL,NULL,NULL),
-(512,'052002','Compatto series lubricators',NULL,NULL,NULL,NULL,NULL,NULL);
+(512,'052002','Compatto series lubricators',NULL,NULL,NULL,NULL,NULL,NULL),
+(520,'05100101','Modulare series configurable filter units','CC','g',NULL,NULL,NULL,NULL);
 
 -- Articles
 INSERT INTO BD1 VALUES
@@ -569,5 +571,24 @@ INSERT INTO KLM VALUES
 (11,56,561),
 (11,59,591),
 (11,59,592);
+
+-- Configurable filter unit of the Modulare group (family 520): series 21, attributes size (118),
+-- inlet thread (119), element (120); KLM2: a size rules out the other size's thread.
+INSERT INTO Kbd VALUES (520,'D01',21);
+INSERT INTO K1I VALUES (21,'GFC','Gruppo filtro configurabile');
+INSERT INTO K1E VALUES (21,'GFC','Configurable filter unit');
+INSERT INTO Kl1 VALUES (21,118,1,1,'0'),(21,119,2,2,'0'),(21,120,3,1,' ');
+INSERT INTO L1I VALUES (118,'Taglia',0),(119,'Filetto in ingresso',0),(120,'Elemento',0);
+INSERT INTO L1E VALUES (118,'Size',0),(119,'Inlet thread',0),(120,'Element',0);
+INSERT INTO M1I VALUES
+(118,1181,'1','','Taglia Modulare 1'),(118,1182,'2','','Taglia Modulare 2'),
+(119,1191,'14','','Filetto 1/4"'),(119,1192,'12','','Filetto 1/2"'),
+(120,1201,'F','','Filtro 20 µm'),(120,1202,'C','','Filtro a coalescenza 0,01 µm');
+INSERT INTO M1E VALUES
+(118,1181,'1','','Size Modulare 1'),(118,1182,'2','','Size Modulare 2'),
+(119,1191,'14','','Thread 1/4"'),(119,1192,'12','','Thread 1/2"'),
+(120,1201,'F','','Filter 20 µm'),(120,1202,'C','','Coalescing filter 0.01 µm');
+INSERT INTO KLM VALUES (21,118,1181),(21,118,1182),(21,119,1191),(21,119,1192),(21,120,1201),(21,120,1202);
+INSERT INTO KLM2 VALUES (21,118,1181,119,1192),(21,118,1182,119,1191);
 
 COMMIT;
