@@ -219,12 +219,6 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Public ReadOnly Property FieldCount As Integer
-            Get
-                Return Nomi.Length
-            End Get
-        End Property
-
         Public Function Read() As Boolean
             If Chiuso Then Throw New InvalidOperationException("The reader is closed.")
             If Posizione < Righe.Count Then Posizione += 1
