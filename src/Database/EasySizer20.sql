@@ -1,0 +1,319 @@
+-- EasySizer20: the sizing tables (Connessioni.DaiConnessioneEasySizer, Database\EasySizer20.mdb).
+-- SQL text that SQLite runs; the OLE DB replacement in stubs/ builds the database from it.
+-- Units: pressures bar (gauge), flows Nl/min, conductances Nl/(min*bar), diameters mm, times s.
+-- Numbers are NOT NULL (the program reads them through NtZD and compares them); text ignores case
+-- as Jet's does.
+
+BEGIN;
+
+-- Delay before the piston moves and safety factor, one row per bore of
+-- CylinderSizer.DiametriNormalizzati.
+CREATE TABLE tempidiritardo (
+  diametro REAL NOT NULL DEFAULT 0,
+  tempotdtr REAL NOT NULL DEFAULT 0,
+  safetyfactor REAL NOT NULL DEFAULT 0
+);
+
+-- Settings: key 1 = default maximum impact speed (m/s).
+CREATE TABLE setup (
+  key INTEGER NOT NULL DEFAULT 0,
+  n1 REAL NOT NULL DEFAULT 0
+);
+
+-- Friction coefficients offered for the load.
+CREATE TABLE attriti (
+  id INTEGER NOT NULL DEFAULT 0,
+  descrizione TEXT COLLATE NOCASE,
+  descrizioneinglese TEXT COLLATE NOCASE,
+  attrito REAL NOT NULL DEFAULT 0
+);
+
+-- Tubes: outer and inner diameter, conductance of one metre (c1metro), highest conductance of a
+-- short tube (cmax), critical pressure ratio (b).
+CREATE TABLE conduttanza (
+  id INTEGER NOT NULL DEFAULT 0,
+  desterno REAL NOT NULL DEFAULT 0,
+  dinterno REAL NOT NULL DEFAULT 0,
+  c1metro REAL NOT NULL DEFAULT 0,
+  cmax REAL NOT NULL DEFAULT 0,
+  b REAL NOT NULL DEFAULT 0
+);
+
+-- Valves (ids below 1000): nominal flow, conductance, critical pressure ratio and the tubes that
+-- fit their ports (destN/dintN, by rising inner diameter, 0 = none).
+CREATE TABLE valvole (
+  id INTEGER NOT NULL DEFAULT 0,
+  tipo TEXT COLLATE NOCASE,
+  qnom REAL NOT NULL DEFAULT 0,
+  conduttanza REAL NOT NULL DEFAULT 0,
+  coeffb REAL NOT NULL DEFAULT 0,
+  dest1 REAL NOT NULL DEFAULT 0, dest2 REAL NOT NULL DEFAULT 0, dest3 REAL NOT NULL DEFAULT 0, dest4 REAL NOT NULL DEFAULT 0,
+  dest5 REAL NOT NULL DEFAULT 0, dest6 REAL NOT NULL DEFAULT 0, dest7 REAL NOT NULL DEFAULT 0, dest8 REAL NOT NULL DEFAULT 0,
+  dint1 REAL NOT NULL DEFAULT 0, dint2 REAL NOT NULL DEFAULT 0, dint3 REAL NOT NULL DEFAULT 0, dint4 REAL NOT NULL DEFAULT 0,
+  dint5 REAL NOT NULL DEFAULT 0, dint6 REAL NOT NULL DEFAULT 0, dint7 REAL NOT NULL DEFAULT 0, dint8 REAL NOT NULL DEFAULT 0
+);
+
+-- Valves on manifold bases (ids from 1000): as valvole, plus tipo1, the base code that
+-- conversionetipo1 turns into ways/positions and function names.
+CREATE TABLE valvoleeb80 (
+  id INTEGER NOT NULL DEFAULT 0,
+  tipo TEXT COLLATE NOCASE,
+  tipo1 TEXT COLLATE NOCASE,
+  qnom REAL NOT NULL DEFAULT 0,
+  conduttanza REAL NOT NULL DEFAULT 0,
+  coeffb REAL NOT NULL DEFAULT 0,
+  dest1 REAL NOT NULL DEFAULT 0, dest2 REAL NOT NULL DEFAULT 0, dest3 REAL NOT NULL DEFAULT 0, dest4 REAL NOT NULL DEFAULT 0,
+  dest5 REAL NOT NULL DEFAULT 0, dest6 REAL NOT NULL DEFAULT 0, dest7 REAL NOT NULL DEFAULT 0, dest8 REAL NOT NULL DEFAULT 0,
+  dint1 REAL NOT NULL DEFAULT 0, dint2 REAL NOT NULL DEFAULT 0, dint3 REAL NOT NULL DEFAULT 0, dint4 REAL NOT NULL DEFAULT 0,
+  dint5 REAL NOT NULL DEFAULT 0, dint6 REAL NOT NULL DEFAULT 0, dint7 REAL NOT NULL DEFAULT 0, dint8 REAL NOT NULL DEFAULT 0
+);
+
+CREATE TABLE conversionetipo1 (
+  valoretipo1 TEXT COLLATE NOCASE,
+  valoreschemavie TEXT COLLATE NOCASE,
+  denominazionefunzionale TEXT COLLATE NOCASE,
+  denominazionefunzionaleen TEXT COLLATE NOCASE
+);
+
+-- Air-treatment groups: per group (gruppo), size (famiglia) and component code (FIL, FR, REG,
+-- LUB, ...), the conductance (valorec) and critical pressure ratio (valoreb) of the element.
+CREATE TABLE gruppi (
+  gruppo TEXT COLLATE NOCASE,
+  famiglia TEXT COLLATE NOCASE,
+  componente TEXT COLLATE NOCASE,
+  ordine INTEGER NOT NULL DEFAULT 0,
+  valoreb REAL NOT NULL DEFAULT 0,
+  valorec REAL NOT NULL DEFAULT 0
+);
+
+-- One row per group (famiglia) and size (taglia): pressure rating, port, and for each component
+-- code the catalogue family code prefixes (d1i.cod_ind) that supply it ("00" = none, "-" between
+-- prefixes); tipoN_vario = a run of component codes sold as one unit, Ind_tipoN_vario its prefix.
+CREATE TABLE famiglie (
+  famiglia TEXT COLLATE NOCASE,
+  taglia TEXT COLLATE NOCASE,
+  maxpressione REAL NOT NULL DEFAULT 0,
+  attacco TEXT COLLATE NOCASE,
+  IND_FIL TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_FR TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_REG TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_LUB TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_DEP TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_V3V TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_APR TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_PA TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_AC TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  IND_PS TEXT COLLATE NOCASE NOT NULL DEFAULT '00',
+  tipo1_vario TEXT COLLATE NOCASE, tipo2_vario TEXT COLLATE NOCASE, tipo3_vario TEXT COLLATE NOCASE,
+  tipo4_vario TEXT COLLATE NOCASE, tipo5_vario TEXT COLLATE NOCASE, tipo6_vario TEXT COLLATE NOCASE,
+  tipo7_vario TEXT COLLATE NOCASE, tipo8_vario TEXT COLLATE NOCASE, tipo9_vario TEXT COLLATE NOCASE,
+  tipo10_vario TEXT COLLATE NOCASE,
+  Ind_tipo1_vario TEXT COLLATE NOCASE, Ind_tipo2_vario TEXT COLLATE NOCASE, Ind_tipo3_vario TEXT COLLATE NOCASE,
+  Ind_tipo4_vario TEXT COLLATE NOCASE, Ind_tipo5_vario TEXT COLLATE NOCASE, Ind_tipo6_vario TEXT COLLATE NOCASE,
+  Ind_tipo7_vario TEXT COLLATE NOCASE, Ind_tipo8_vario TEXT COLLATE NOCASE, Ind_tipo9_vario TEXT COLLATE NOCASE,
+  Ind_tipo10_vario TEXT COLLATE NOCASE
+);
+
+-- Tubes (inner diameter, a conduttanza.dinterno) that fit each group and size.
+CREATE TABLE gruppi_tubi (
+  gruppo TEXT COLLATE NOCASE,
+  famiglia TEXT COLLATE NOCASE,
+  tubo REAL NOT NULL DEFAULT 0
+);
+
+-- Regulator flow (Nl/min) at a pressure drop of 0.5 and 1 bar below the setting: one row per
+-- setting (pregolata, bar), one column per inlet pressure P2..P20 (bar).
+CREATE TABLE portatadeltap05bar (
+  gruppo TEXT COLLATE NOCASE,
+  famiglia TEXT COLLATE NOCASE,
+  componente TEXT COLLATE NOCASE,
+  pregolata REAL NOT NULL DEFAULT 0,
+  P2 REAL NOT NULL DEFAULT 0, P3 REAL NOT NULL DEFAULT 0, P4 REAL NOT NULL DEFAULT 0, P5 REAL NOT NULL DEFAULT 0,
+  P6 REAL NOT NULL DEFAULT 0, P7 REAL NOT NULL DEFAULT 0, P8 REAL NOT NULL DEFAULT 0, P9 REAL NOT NULL DEFAULT 0,
+  P10 REAL NOT NULL DEFAULT 0, P11 REAL NOT NULL DEFAULT 0, P12 REAL NOT NULL DEFAULT 0, P13 REAL NOT NULL DEFAULT 0,
+  P14 REAL NOT NULL DEFAULT 0, P15 REAL NOT NULL DEFAULT 0, P16 REAL NOT NULL DEFAULT 0, P17 REAL NOT NULL DEFAULT 0,
+  P18 REAL NOT NULL DEFAULT 0, P19 REAL NOT NULL DEFAULT 0, P20 REAL NOT NULL DEFAULT 0
+);
+
+CREATE TABLE portatadeltap1bar (
+  gruppo TEXT COLLATE NOCASE,
+  famiglia TEXT COLLATE NOCASE,
+  componente TEXT COLLATE NOCASE,
+  pregolata REAL NOT NULL DEFAULT 0,
+  P2 REAL NOT NULL DEFAULT 0, P3 REAL NOT NULL DEFAULT 0, P4 REAL NOT NULL DEFAULT 0, P5 REAL NOT NULL DEFAULT 0,
+  P6 REAL NOT NULL DEFAULT 0, P7 REAL NOT NULL DEFAULT 0, P8 REAL NOT NULL DEFAULT 0, P9 REAL NOT NULL DEFAULT 0,
+  P10 REAL NOT NULL DEFAULT 0, P11 REAL NOT NULL DEFAULT 0, P12 REAL NOT NULL DEFAULT 0, P13 REAL NOT NULL DEFAULT 0,
+  P14 REAL NOT NULL DEFAULT 0, P15 REAL NOT NULL DEFAULT 0, P16 REAL NOT NULL DEFAULT 0, P17 REAL NOT NULL DEFAULT 0,
+  P18 REAL NOT NULL DEFAULT 0, P19 REAL NOT NULL DEFAULT 0, P20 REAL NOT NULL DEFAULT 0
+);
+
+-- Rows
+
+INSERT INTO tempidiritardo VALUES
+(8,0.025,1.2),(10,0.025,1.2),(12,0.025,1.2),(16,0.05,1.2),(20,0.05,1.2),(25,0.05,1.2),
+(32,0.05,1.2),(40,0.1,1.2),(50,0.1,1.2),(63,0.1,1.2),(80,0.15,1.2),(100,0.15,1.2),
+(125,0.15,1.2),(160,0.2,1.2),(200,0.2,1.2),(250,0.25,1.2),(320,0.25,1.2);
+
+INSERT INTO setup VALUES (1,1);
+
+INSERT INTO attriti VALUES
+(1,'Acciaio su acciaio lubrificato','Steel on steel, lubricated',0.1),
+(2,'Acciaio su acciaio a secco','Steel on steel, dry',0.2),
+(3,'Acciaio su bronzo','Steel on bronze',0.15),
+(4,'Acciaio su PTFE','Steel on PTFE',0.05),
+(5,'Guida a ricircolo di sfere','Recirculating ball guide',0.01),
+(6,'Legno su acciaio','Wood on steel',0.4),
+(7,'Gomma su acciaio','Rubber on steel',0.6);
+
+INSERT INTO conduttanza VALUES
+(1,4,2.5,12,40,0.4),
+(2,6,4,40,130,0.4),
+(3,8,6,95,300,0.4),
+(4,10,8,180,560,0.42),
+(5,12,9,250,780,0.42),
+(6,14,11,390,1200,0.44),
+(7,16,12,470,1450,0.44);
+
+INSERT INTO valvole (id,tipo,qnom,conduttanza,coeffb,dest1,dest2,dest3,dint1,dint2,dint3) VALUES
+(1,'Valvola 5/2 M5',150,36,0.3,4,6,0,2.5,4,0),
+(2,'Valvola 5/2 G1/8',500,120,0.3,6,8,0,4,6,0),
+(3,'Valvola 5/2 G1/4',1000,240,0.32,8,10,12,6,8,9),
+(4,'Valvola 5/2 G1/2',2500,600,0.35,12,14,16,9,11,12);
+
+INSERT INTO valvoleeb80 (id,tipo,tipo1,qnom,conduttanza,coeffb,dest1,dest2,dest3,dint1,dint2,dint3) VALUES
+(1001,'EB 80 5/2 monostabile','52M',800,190,0.3,6,8,10,4,6,8),
+(1002,'EB 80 3/2 NC','32NC',700,165,0.3,6,8,0,4,6,0),
+(1003,'EB 80 5/3 centri chiusi','53CC',350,85,0.28,4,6,0,2.5,4,0);
+
+INSERT INTO conversionetipo1 VALUES
+('52M','5/2','Valvola elettropneumatica su base 5/2 monostabile','Valve Electro-pnneumatic on base 5/2 single solenoid'),
+('32NC','3/2 NC','Valvola elettropneumatica su base 3/2 NC normalmente chiusa','Valve Electro-pnneumatic on base 3/2 NC normally closed'),
+('53CC','5/3 CC','Valvola elettropneumatica su base 5/3 CC centri chiusi','Valve Electro-pnneumatic on base 5/3 CC closed centres');
+
+INSERT INTO gruppi VALUES
+('Modulare','Modulare 1 1/4','FIL',1,0.35,400),
+('Modulare','Modulare 1 1/4','FR',1,0.3,350),
+('Modulare','Modulare 1 1/4','REG',1,0.3,380),
+('Modulare','Modulare 1 1/4','LUB',1,0.4,420),
+('Modulare','Modulare 2 1/2','FIL',2,0.35,1000),
+('Modulare','Modulare 2 1/2','FR',2,0.3,900),
+('Modulare','Modulare 2 1/2','REG',2,0.3,950),
+('Modulare','Modulare 2 1/2','LUB',2,0.4,1050),
+('Compatto','Compatto 1 1/8','FR',1,0.3,160),
+('Compatto','Compatto 1 1/8','LUB',1,0.4,200);
+
+INSERT INTO famiglie (famiglia,taglia,maxpressione,attacco,IND_FIL,IND_FR,IND_REG,IND_LUB) VALUES
+('Modulare','Modulare 1 1/4',15,'1/4','051001','051004','051002','051003'),
+('Modulare','Modulare 2 1/2',15,'1/2','051001','051004','051002','051003'),
+('Compatto','Compatto 1 1/8',10,'1/8','00','052001','00','052002');
+
+INSERT INTO gruppi_tubi VALUES
+('Modulare','Modulare 1 1/4',6),('Modulare','Modulare 1 1/4',8),
+('Modulare','Modulare 2 1/2',9),('Modulare','Modulare 2 1/2',11),('Modulare','Modulare 2 1/2',12),
+('Compatto','Compatto 1 1/8',4),('Compatto','Compatto 1 1/8',6);
+
+-- Regulator flow, Nl/min
+INSERT INTO portatadeltap05bar VALUES
+('Modulare','Modulare 1 1/4','REG',1,180,300,300,300,300,300,300,300,300,300,300,300,300,300,300,300,300,300,300),
+('Modulare','Modulare 1 1/4','REG',2,90,270,450,450,450,450,450,450,450,450,450,450,450,450,450,450,450,450,450),
+('Modulare','Modulare 1 1/4','REG',3,0,120,360,600,600,600,600,600,600,600,600,600,600,600,600,600,600,600,600),
+('Modulare','Modulare 1 1/4','REG',4,0,0,150,450,750,750,750,750,750,750,750,750,750,750,750,750,750,750,750),
+('Modulare','Modulare 1 1/4','REG',5,0,0,0,180,540,900,900,900,900,900,900,900,900,900,900,900,900,900,900),
+('Modulare','Modulare 1 1/4','REG',6,0,0,0,0,210,630,1050,1050,1050,1050,1050,1050,1050,1050,1050,1050,1050,1050,1050),
+('Modulare','Modulare 1 1/4','REG',7,0,0,0,0,0,240,720,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200),
+('Modulare','Modulare 1 1/4','REG',8,0,0,0,0,0,0,270,810,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350),
+('Modulare','Modulare 1 1/4','REG',9,0,0,0,0,0,0,0,300,900,1500,1500,1500,1500,1500,1500,1500,1500,1500,1500),
+('Modulare','Modulare 1 1/4','REG',10,0,0,0,0,0,0,0,0,330,990,1650,1650,1650,1650,1650,1650,1650,1650,1650),
+('Modulare','Modulare 1 1/4','FR',1,160,260,260,260,260,260,260,260,260,260,260,260,260,260,260,260,260,260,260),
+('Modulare','Modulare 1 1/4','FR',2,80,230,390,390,390,390,390,390,390,390,390,390,390,390,390,390,390,390,390),
+('Modulare','Modulare 1 1/4','FR',3,0,100,310,520,520,520,520,520,520,520,520,520,520,520,520,520,520,520,520),
+('Modulare','Modulare 1 1/4','FR',4,0,0,130,390,650,650,650,650,650,650,650,650,650,650,650,650,650,650,650),
+('Modulare','Modulare 1 1/4','FR',5,0,0,0,160,470,780,780,780,780,780,780,780,780,780,780,780,780,780,780),
+('Modulare','Modulare 1 1/4','FR',6,0,0,0,0,180,550,910,910,910,910,910,910,910,910,910,910,910,910,910),
+('Modulare','Modulare 1 1/4','FR',7,0,0,0,0,0,210,620,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040),
+('Modulare','Modulare 1 1/4','FR',8,0,0,0,0,0,0,230,700,1170,1170,1170,1170,1170,1170,1170,1170,1170,1170,1170),
+('Modulare','Modulare 1 1/4','FR',9,0,0,0,0,0,0,0,260,780,1300,1300,1300,1300,1300,1300,1300,1300,1300,1300),
+('Modulare','Modulare 1 1/4','FR',10,0,0,0,0,0,0,0,0,290,860,1430,1430,1430,1430,1430,1430,1430,1430,1430),
+('Modulare','Modulare 2 1/2','REG',1,540,900,900,900,900,900,900,900,900,900,900,900,900,900,900,900,900,900,900),
+('Modulare','Modulare 2 1/2','REG',2,270,810,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350,1350),
+('Modulare','Modulare 2 1/2','REG',3,0,360,1080,1800,1800,1800,1800,1800,1800,1800,1800,1800,1800,1800,1800,1800,1800,1800,1800),
+('Modulare','Modulare 2 1/2','REG',4,0,0,450,1350,2250,2250,2250,2250,2250,2250,2250,2250,2250,2250,2250,2250,2250,2250,2250),
+('Modulare','Modulare 2 1/2','REG',5,0,0,0,540,1620,2700,2700,2700,2700,2700,2700,2700,2700,2700,2700,2700,2700,2700,2700),
+('Modulare','Modulare 2 1/2','REG',6,0,0,0,0,630,1890,3150,3150,3150,3150,3150,3150,3150,3150,3150,3150,3150,3150,3150),
+('Modulare','Modulare 2 1/2','REG',7,0,0,0,0,0,720,2160,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600),
+('Modulare','Modulare 2 1/2','REG',8,0,0,0,0,0,0,810,2430,4050,4050,4050,4050,4050,4050,4050,4050,4050,4050,4050),
+('Modulare','Modulare 2 1/2','REG',9,0,0,0,0,0,0,0,900,2700,4500,4500,4500,4500,4500,4500,4500,4500,4500,4500),
+('Modulare','Modulare 2 1/2','REG',10,0,0,0,0,0,0,0,0,990,2970,4950,4950,4950,4950,4950,4950,4950,4950,4950),
+('Modulare','Modulare 2 1/2','FR',1,480,800,800,800,800,800,800,800,800,800,800,800,800,800,800,800,800,800,800),
+('Modulare','Modulare 2 1/2','FR',2,240,720,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200),
+('Modulare','Modulare 2 1/2','FR',3,0,320,960,1600,1600,1600,1600,1600,1600,1600,1600,1600,1600,1600,1600,1600,1600,1600,1600),
+('Modulare','Modulare 2 1/2','FR',4,0,0,400,1200,2000,2000,2000,2000,2000,2000,2000,2000,2000,2000,2000,2000,2000,2000,2000),
+('Modulare','Modulare 2 1/2','FR',5,0,0,0,480,1440,2400,2400,2400,2400,2400,2400,2400,2400,2400,2400,2400,2400,2400,2400),
+('Modulare','Modulare 2 1/2','FR',6,0,0,0,0,560,1680,2800,2800,2800,2800,2800,2800,2800,2800,2800,2800,2800,2800,2800),
+('Modulare','Modulare 2 1/2','FR',7,0,0,0,0,0,640,1920,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200),
+('Modulare','Modulare 2 1/2','FR',8,0,0,0,0,0,0,720,2160,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600),
+('Modulare','Modulare 2 1/2','FR',9,0,0,0,0,0,0,0,800,2400,4000,4000,4000,4000,4000,4000,4000,4000,4000,4000),
+('Modulare','Modulare 2 1/2','FR',10,0,0,0,0,0,0,0,0,880,2640,4400,4400,4400,4400,4400,4400,4400,4400,4400),
+('Compatto','Compatto 1 1/8','FR',1,70,120,120,120,120,120,120,120,120,120,120,120,120,120,120,120,120,120,120),
+('Compatto','Compatto 1 1/8','FR',2,40,110,180,180,180,180,180,180,180,180,180,180,180,180,180,180,180,180,180),
+('Compatto','Compatto 1 1/8','FR',3,0,50,140,240,240,240,240,240,240,240,240,240,240,240,240,240,240,240,240),
+('Compatto','Compatto 1 1/8','FR',4,0,0,60,180,300,300,300,300,300,300,300,300,300,300,300,300,300,300,300),
+('Compatto','Compatto 1 1/8','FR',5,0,0,0,70,220,360,360,360,360,360,360,360,360,360,360,360,360,360,360),
+('Compatto','Compatto 1 1/8','FR',6,0,0,0,0,80,250,420,420,420,420,420,420,420,420,420,420,420,420,420),
+('Compatto','Compatto 1 1/8','FR',7,0,0,0,0,0,100,290,480,480,480,480,480,480,480,480,480,480,480,480),
+('Compatto','Compatto 1 1/8','FR',8,0,0,0,0,0,0,110,320,540,540,540,540,540,540,540,540,540,540,540),
+('Compatto','Compatto 1 1/8','FR',9,0,0,0,0,0,0,0,120,360,600,600,600,600,600,600,600,600,600,600),
+('Compatto','Compatto 1 1/8','FR',10,0,0,0,0,0,0,0,0,130,400,660,660,660,660,660,660,660,660,660);
+INSERT INTO portatadeltap1bar VALUES
+('Modulare','Modulare 1 1/4','REG',1,290,480,480,480,480,480,480,480,480,480,480,480,480,480,480,480,480,480,480),
+('Modulare','Modulare 1 1/4','REG',2,140,430,720,720,720,720,720,720,720,720,720,720,720,720,720,720,720,720,720),
+('Modulare','Modulare 1 1/4','REG',3,0,190,580,960,960,960,960,960,960,960,960,960,960,960,960,960,960,960,960),
+('Modulare','Modulare 1 1/4','REG',4,0,0,240,720,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200,1200),
+('Modulare','Modulare 1 1/4','REG',5,0,0,0,290,860,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440),
+('Modulare','Modulare 1 1/4','REG',6,0,0,0,0,340,1010,1680,1680,1680,1680,1680,1680,1680,1680,1680,1680,1680,1680,1680),
+('Modulare','Modulare 1 1/4','REG',7,0,0,0,0,0,380,1150,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920),
+('Modulare','Modulare 1 1/4','REG',8,0,0,0,0,0,0,430,1300,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160),
+('Modulare','Modulare 1 1/4','REG',9,0,0,0,0,0,0,0,480,1440,2400,2400,2400,2400,2400,2400,2400,2400,2400,2400),
+('Modulare','Modulare 1 1/4','REG',10,0,0,0,0,0,0,0,0,530,1580,2640,2640,2640,2640,2640,2640,2640,2640,2640),
+('Modulare','Modulare 1 1/4','FR',1,250,420,420,420,420,420,420,420,420,420,420,420,420,420,420,420,420,420,420),
+('Modulare','Modulare 1 1/4','FR',2,120,370,620,620,620,620,620,620,620,620,620,620,620,620,620,620,620,620,620),
+('Modulare','Modulare 1 1/4','FR',3,0,170,500,830,830,830,830,830,830,830,830,830,830,830,830,830,830,830,830),
+('Modulare','Modulare 1 1/4','FR',4,0,0,210,620,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040,1040),
+('Modulare','Modulare 1 1/4','FR',5,0,0,0,250,750,1250,1250,1250,1250,1250,1250,1250,1250,1250,1250,1250,1250,1250,1250),
+('Modulare','Modulare 1 1/4','FR',6,0,0,0,0,290,870,1460,1460,1460,1460,1460,1460,1460,1460,1460,1460,1460,1460,1460),
+('Modulare','Modulare 1 1/4','FR',7,0,0,0,0,0,330,1000,1660,1660,1660,1660,1660,1660,1660,1660,1660,1660,1660,1660),
+('Modulare','Modulare 1 1/4','FR',8,0,0,0,0,0,0,370,1120,1870,1870,1870,1870,1870,1870,1870,1870,1870,1870,1870),
+('Modulare','Modulare 1 1/4','FR',9,0,0,0,0,0,0,0,420,1250,2080,2080,2080,2080,2080,2080,2080,2080,2080,2080),
+('Modulare','Modulare 1 1/4','FR',10,0,0,0,0,0,0,0,0,460,1370,2290,2290,2290,2290,2290,2290,2290,2290,2290),
+('Modulare','Modulare 2 1/2','REG',1,860,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440,1440),
+('Modulare','Modulare 2 1/2','REG',2,430,1300,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160,2160),
+('Modulare','Modulare 2 1/2','REG',3,0,580,1730,2880,2880,2880,2880,2880,2880,2880,2880,2880,2880,2880,2880,2880,2880,2880,2880),
+('Modulare','Modulare 2 1/2','REG',4,0,0,720,2160,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600,3600),
+('Modulare','Modulare 2 1/2','REG',5,0,0,0,860,2590,4320,4320,4320,4320,4320,4320,4320,4320,4320,4320,4320,4320,4320,4320),
+('Modulare','Modulare 2 1/2','REG',6,0,0,0,0,1010,3020,5040,5040,5040,5040,5040,5040,5040,5040,5040,5040,5040,5040,5040),
+('Modulare','Modulare 2 1/2','REG',7,0,0,0,0,0,1150,3460,5760,5760,5760,5760,5760,5760,5760,5760,5760,5760,5760,5760),
+('Modulare','Modulare 2 1/2','REG',8,0,0,0,0,0,0,1300,3890,6480,6480,6480,6480,6480,6480,6480,6480,6480,6480,6480),
+('Modulare','Modulare 2 1/2','REG',9,0,0,0,0,0,0,0,1440,4320,7200,7200,7200,7200,7200,7200,7200,7200,7200,7200),
+('Modulare','Modulare 2 1/2','REG',10,0,0,0,0,0,0,0,0,1580,4750,7920,7920,7920,7920,7920,7920,7920,7920,7920),
+('Modulare','Modulare 2 1/2','FR',1,770,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280,1280),
+('Modulare','Modulare 2 1/2','FR',2,380,1150,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920,1920),
+('Modulare','Modulare 2 1/2','FR',3,0,510,1540,2560,2560,2560,2560,2560,2560,2560,2560,2560,2560,2560,2560,2560,2560,2560,2560),
+('Modulare','Modulare 2 1/2','FR',4,0,0,640,1920,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200,3200),
+('Modulare','Modulare 2 1/2','FR',5,0,0,0,770,2300,3840,3840,3840,3840,3840,3840,3840,3840,3840,3840,3840,3840,3840,3840),
+('Modulare','Modulare 2 1/2','FR',6,0,0,0,0,900,2690,4480,4480,4480,4480,4480,4480,4480,4480,4480,4480,4480,4480,4480),
+('Modulare','Modulare 2 1/2','FR',7,0,0,0,0,0,1020,3070,5120,5120,5120,5120,5120,5120,5120,5120,5120,5120,5120,5120),
+('Modulare','Modulare 2 1/2','FR',8,0,0,0,0,0,0,1150,3460,5760,5760,5760,5760,5760,5760,5760,5760,5760,5760,5760),
+('Modulare','Modulare 2 1/2','FR',9,0,0,0,0,0,0,0,1280,3840,6400,6400,6400,6400,6400,6400,6400,6400,6400,6400),
+('Modulare','Modulare 2 1/2','FR',10,0,0,0,0,0,0,0,0,1410,4220,7040,7040,7040,7040,7040,7040,7040,7040,7040),
+('Compatto','Compatto 1 1/8','FR',1,120,190,190,190,190,190,190,190,190,190,190,190,190,190,190,190,190,190,190),
+('Compatto','Compatto 1 1/8','FR',2,60,170,290,290,290,290,290,290,290,290,290,290,290,290,290,290,290,290,290),
+('Compatto','Compatto 1 1/8','FR',3,0,80,230,380,380,380,380,380,380,380,380,380,380,380,380,380,380,380,380),
+('Compatto','Compatto 1 1/8','FR',4,0,0,100,290,480,480,480,480,480,480,480,480,480,480,480,480,480,480,480),
+('Compatto','Compatto 1 1/8','FR',5,0,0,0,120,350,580,580,580,580,580,580,580,580,580,580,580,580,580,580),
+('Compatto','Compatto 1 1/8','FR',6,0,0,0,0,130,400,670,670,670,670,670,670,670,670,670,670,670,670,670),
+('Compatto','Compatto 1 1/8','FR',7,0,0,0,0,0,150,460,770,770,770,770,770,770,770,770,770,770,770,770),
+('Compatto','Compatto 1 1/8','FR',8,0,0,0,0,0,0,170,520,860,860,860,860,860,860,860,860,860,860,860),
+('Compatto','Compatto 1 1/8','FR',9,0,0,0,0,0,0,0,190,580,960,960,960,960,960,960,960,960,960,960),
+('Compatto','Compatto 1 1/8','FR',10,0,0,0,0,0,0,0,0,210,630,1060,1060,1060,1060,1060,1060,1060,1060,1060);
+
+COMMIT;
