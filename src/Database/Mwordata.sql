@@ -204,7 +204,7 @@ CREATE TABLE SIM_CONFIGURA (
 INSERT INTO D1I VALUES
 (101,'0101','Cilindri ISO 15552',NULL,NULL,NULL,NULL,NULL,NULL),
 (102,'0102','Minicilindri ISO 6432',NULL,NULL,NULL,NULL,NULL,NULL),
-(103,'0103','Cilindri compatti configurabili','CC',NULL,NULL,NULL,NULL,NULL),
+(103,'0103','Cilindri compatti configurabili','CC',NULL,NULL,'cilindro.bmp',NULL,NULL),
 (201,'0201','Valvole elettropneumatiche',NULL,NULL,NULL,NULL,NULL,NULL),
 (202,'0202','Valvole pneumatiche',NULL,NULL,NULL,NULL,NULL,NULL),
 (203,'0401','EB 80 valvole su base',NULL,NULL,NULL,NULL,NULL,NULL),
@@ -218,7 +218,7 @@ INSERT INTO D1I VALUES
 INSERT INTO D1E VALUES
 (101,'0101','ISO 15552 cylinders',NULL,NULL,NULL,NULL,NULL,NULL),
 (102,'0102','ISO 6432 mini cylinders',NULL,NULL,NULL,NULL,NULL,NULL),
-(103,'0103','Configurable compact cylinders','CC',NULL,NULL,NULL,NULL,NULL),
+(103,'0103','Configurable compact cylinders','CC',NULL,NULL,'cilindro.bmp',NULL,NULL),
 (201,'0201','Electro-pneumatic valves',NULL,NULL,NULL,NULL,NULL,NULL),
 (202,'0202','Pneumatic valves',NULL,NULL,NULL,NULL,NULL,NULL),
 (203,'0401','EB 80 valves on base',NULL,NULL,NULL,NULL,NULL,NULL),
