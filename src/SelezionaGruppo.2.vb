@@ -16,7 +16,7 @@ Partial Public Class SelezionaGruppo
     ''' equals PerOffline.GruppoInSelezione, then marks as "****" the later slots that the matching
     ''' variant already covers.
     ''' </summary>
-    Private Sub DataGridView2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellContentClick
         Dim sqlConn As Data.OleDb.OleDbConnection
         Dim cmdT1 As System.Data.OleDb.OleDbCommand
         Dim sel1 As String = ""
@@ -149,7 +149,7 @@ Partial Public Class SelezionaGruppo
         ' ValveCatalog.CodiceSelezionato and prints its sheet; no group slot is touched.
         If i > 1 And x = 2 Then
             ValveCatalog.CodiceSelezionato = DataGridView2.Item(0, i).Value
-            StampaSchedaTecnica(ValveCatalog.CodiceSelezionato)
+            SelezionaValvola.StampaSchedaTecnica(ValveCatalog.CodiceSelezionato)
         End If
 
         ' Column 0 selects the article. The lookups that follow resolve its id_art and then its

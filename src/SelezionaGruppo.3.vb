@@ -25,7 +25,7 @@ Partial Public Class SelezionaGruppo
     ''' Looks up the long description of each of the ten chosen component codes, then rebuilds the
     ''' calling grid as a header row, a group row and one row per filled group slot.
     ''' </summary>
-    Private Sub MenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem1_Click(sender As Object, e As EventArgs) Handles MenuItem1.Click
 
         Dim MyComandoOle As OleDbCommand
         Dim MiaStringaConnessione As String
@@ -535,7 +535,7 @@ Partial Public Class SelezionaGruppo
         Me.Close()
     End Sub
 
-    Private Sub SelezionaGruppo_Resize(sender As Object, e As EventArgs)
+    Private Sub SelezionaGruppo_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         ' Keeps both grids and the label 50 pixels narrower than the outer width of the form,
         ' which includes its borders.
         DataGridView1.Width = Me.Width - 50

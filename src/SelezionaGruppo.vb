@@ -7,7 +7,7 @@ Partial Public Class SelezionaGruppo
     ''' selection. Columns 0 to 2 hold group, family and tube diameter; columns 3 to 12 map to
     ''' composition slots 1 to 10.
     ''' </summary>
-    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
 
         ' DataGridView2 is cleared and hidden on every click, so a candidate list from an earlier

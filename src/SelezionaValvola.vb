@@ -684,7 +684,7 @@ Public Class SelezionaValvola
     ''' the PDF viewer form. All data is read into arrays and the connection closed before the PDF
     ''' is written.
     ''' </summary>
-    Private Sub StampaSchedaTecnica(ByVal Valvola As String)
+    Friend Shared Sub StampaSchedaTecnica(ByVal Valvola As String)
         Dim AppoggioComando1 As OleDb.OleDbCommand
         Dim AppoggioConnessione1 As OleDb.OleDbConnection
         Dim AppoggioConnessione1Stringa As String
