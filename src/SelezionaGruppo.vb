@@ -891,7 +891,7 @@ Partial Public Class SelezionaGruppo
 
                 GruppoInCorso(contariga) = DaiLingua(Testo9999, "Seleziona ")
                 FamigliaInCorso(contariga) = DaiLingua(Testo0018, "Descrizione")
-                ' Grid 2 reads only the group, family and diameter arrays, so only those three are
+                ' Grid 2 shows only the group and family arrays; those and the diameter array are
                 ' grown for each candidate.
                 For ii = 1 To NumeroComp
                     contariga = contariga + 1
@@ -903,7 +903,7 @@ Partial Public Class SelezionaGruppo
                 Next ii
 
             End If
-            DataGridView2.RowCount = 1
+            DataGridView2.Rows.Clear() ' as RowCount = 1, but on Mono the new row then also gets the image column below
             DataGridView2.Top = AltezzaLivello
             If contariga > 0 Then
                 For ii = 1 To contariga
@@ -915,8 +915,7 @@ Partial Public Class SelezionaGruppo
                         GruppoInCorso(ii) = Mid(GruppoInCorso(ii), 4)
                     End If
 
-                    Dim row0() As String = {GruppoInCorso(ii), FamigliaInCorso(ii),
-                                            DiametroInCorso(ii)}
+                    Dim row0() As String = {GruppoInCorso(ii), FamigliaInCorso(ii)}
                     righe = row0
                     DataGridView2.Rows.Add(righe)
                 Next ii
