@@ -21,6 +21,7 @@ Partial Class FormPrincipale
         Me.MainMenu1 = New System.Windows.Forms.MainMenu(Me.components)
         Me.MenuApplicazioni = New System.Windows.Forms.MenuItem()
         Me.MenuAttuatori = New System.Windows.Forms.MenuItem()
+        Me.MenuGruppi = New System.Windows.Forms.MenuItem()
         Me.MenuSerbatoio = New System.Windows.Forms.MenuItem()
         Me.MenuBooster = New System.Windows.Forms.MenuItem()
         Me.MenuImpostazioni = New System.Windows.Forms.MenuItem()
@@ -39,7 +40,7 @@ Partial Class FormPrincipale
         'MenuApplicazioni
         '
         Me.MenuApplicazioni.Index = 0
-        Me.MenuApplicazioni.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuAttuatori, Me.MenuSerbatoio, Me.MenuBooster})
+        Me.MenuApplicazioni.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuAttuatori, Me.MenuGruppi, Me.MenuSerbatoio, Me.MenuBooster})
         Me.MenuApplicazioni.Text = "Applicazioni"
         '
         'MenuAttuatori
@@ -47,14 +48,19 @@ Partial Class FormPrincipale
         Me.MenuAttuatori.Index = 0
         Me.MenuAttuatori.Text = "Attuatori/Distributori"
         '
+        'MenuGruppi
+        '
+        Me.MenuGruppi.Index = 1
+        Me.MenuGruppi.Text = "Gruppo trattamento aria"
+        '
         'MenuSerbatoio
         '
-        Me.MenuSerbatoio.Index = 1
+        Me.MenuSerbatoio.Index = 2
         Me.MenuSerbatoio.Text = "Serbatoio"
         '
         'MenuBooster
         '
-        Me.MenuBooster.Index = 2
+        Me.MenuBooster.Index = 3
         Me.MenuBooster.Text = "Booster"
         '
         'MenuImpostazioni
@@ -108,6 +114,7 @@ Partial Class FormPrincipale
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents MenuApplicazioni As System.Windows.Forms.MenuItem
     Friend WithEvents MenuAttuatori As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuGruppi As System.Windows.Forms.MenuItem
     Friend WithEvents MenuSerbatoio As System.Windows.Forms.MenuItem
     Friend WithEvents MenuBooster As System.Windows.Forms.MenuItem
     Friend WithEvents MenuImpostazioni As System.Windows.Forms.MenuItem

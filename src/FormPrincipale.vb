@@ -41,6 +41,7 @@ Public Class FormPrincipale
         MenuApplicazioni.Text = DaiLingua(Testo0143, "Applicazioni")
         Dim Grandezze() As String = {Testo0026, Testo0027, Testo0028, Testo0032, Testo0025, Testo0030, Testo0031, Testo0034, Testo0029, ""}
         MenuAttuatori.Text = Testo0136
+        MenuGruppi.Text = Testo0135
         MenuSerbatoio.Text = Testo0141
         MenuBooster.Text = Testo0142
         MenuImpostazioni.Text = Testo0037
@@ -80,6 +81,10 @@ Public Class FormPrincipale
     Private Sub ApplicazioneChiusa(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Show()
         MostraTesti()
+    End Sub
+
+    Private Sub MenuGruppi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuGruppi.Click
+        FormGruppi.Show()
     End Sub
 
     Private Sub MenuSerbatoio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSerbatoio.Click

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' SelezionaGruppo as the group form opens it: DataGridView1 filled with captions and one result
 ''' (group Modulare, family Modulare 1 1/4, tube 8, slots FIL and LUB of the shipped data), and
