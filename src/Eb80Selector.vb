@@ -412,15 +412,15 @@ Public Class Eb80Selector
         Dim CodiceTABELLAPressione As String, PressioneMinima As Single, PortataMaggiore As Single
         Do While (rec.Read)
             ' 999999 stands for "no limit read" and lets the row pass the flow test. It is
-            ' replaced only when the pressure-joined item matches a flow index and holds a number.
+            ' replaced when the flow-joined item matches a flow index and holds a number.
             PortataMaggiore = 999999
             Call DaiIndiciParametri("Portata")
             For Pzt = 1 To NumeroIndiciParametri
-                If rec("bh1_1.id_item") = IndiciParametri(Pzt) Then
+                If rec(StrFamiglia2 & ".id_item") = IndiciParametri(Pzt) Then
                     ' "*" and "<*>" are not numeric and are skipped so that CSng is never given
                     ' them.
-                    If rec("BH1_1.valore") <> "*" And rec("BH1_1.valore") <> "<*>" Then
-                        PortataMaggiore = CSng(rec("BH1_1.valore"))
+                    If rec(StrFamiglia2 & ".valore") <> "*" And rec(StrFamiglia2 & ".valore") <> "<*>" Then
+                        PortataMaggiore = CSng(rec(StrFamiglia2 & ".valore"))
                         Exit For
                     End If
                 End If

@@ -715,7 +715,7 @@ Public Class SelArticoliVirtuale
         ' is cleared.
         path = Application.StartupPath & dato.GENERALE.PathIco & dato.FAMIGLIA.ICONA
         If File.Exists(path) = True Then
-            Icona.Image = Image.FromFile(path)
+            Icona.Image = Image.FromFile(Replace(path, "\", IO.Path.DirectorySeparatorChar))
         Else
             Icona.Image = Nothing
         End If

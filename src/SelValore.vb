@@ -322,7 +322,7 @@ Public Class SelValore
         icon = Application.StartupPath & (dato.GENERALE.PathIco & dato.FAMIGLIA.ICONA)
         ' A missing icon file clears the picture instead of raising an error.
         If System.IO.File.Exists(icon) = True Then
-            Icona.Image = Image.FromFile(icon)
+            Icona.Image = Image.FromFile(Replace(icon, "\", IO.Path.DirectorySeparatorChar))
         Else
             Icona.Image = Nothing
         End If
@@ -363,9 +363,9 @@ Public Class SelValore
                     max = GetValue(stringa, 2)
                     mystep0 = GetValue(stringa, 3)
                     ' costruire il prompt
-                    mytitling = title & " " & dato.PARAMETRO(i).DESCRIZIONE
+                    mytitling = title & " " & dato.PARAMETRO(ordinale).DESCRIZIONE
 
-                    myprompt = prompt1 & " " & min & "  " & max & "  " & prompt2 & " " & dato.PARAMETRO(ordinale).DESCRIZIONE
+                    myprompt = prompt1 & " " & min & "  " & max & "  " & prompt2 & " " & mystep0
                     ' mettere in sel ordinale il relativo valore numerico scelto
 
                     InputValore.titolo = mytitling

@@ -160,8 +160,8 @@ Public Class SelezionaCilindro
             Next
         End If
 
-        DataGridView1.RowCount = 1
-        DataGridView2.RowCount = 1
+        DataGridView1.RowCount = 0
+        DataGridView2.RowCount = 0
         AltezzaDa = Label19.Location.Y  ' imposto il punto di partenza
         If z > 0 Then  ' ho trovato dei cilindri non configurabili
             Label19.Text = CodiciCilindri(1)
@@ -371,7 +371,8 @@ Public Class SelezionaCilindro
 
         ' FileMode.Create overwrites the previous sheet each time, so only the last printed
         ' cylinder is kept.
-        PdfWriter.GetInstance(Doc, New FileStream(percorsopdf, FileMode.Create))
+        Dim Flusso As New FileStream(percorsopdf, FileMode.Create)
+        PdfWriter.GetInstance(Doc, Flusso)
 
         Doc.Open()
         'inserisco immagine
@@ -501,6 +502,7 @@ Public Class SelezionaCilindro
         Doc.Add(tabella1)
 
         Doc.Close()
+        Flusso.Close()
         ' The viewer receives the full path of the file just written.
         Vedi_pdf.NomeFIlePdf = percorsopdf
         Vedi_pdf.Show()

@@ -535,9 +535,9 @@ Public Class SelezionaValvola
             End If
             appScheda(NumeroElementi) = DaiLingua(Testo0103, "Scheda tecnica")
         Next
-        ' Only the new-row placeholder is left. The first added row, holding the header texts,
-        ' becomes row 0 and valve n lands on row n.
-        DataGridView1.RowCount = 1
+        ' No row is left. The first added row, holding the header texts, becomes row 0 and
+        ' valve n lands on row n.
+        DataGridView1.RowCount = 0
         ' Setting ColumnCount to 4 drops the image column from a previous run, so the print column
         ' is always added back at index 4.
         DataGridView1.ColumnCount = 4
@@ -830,7 +830,8 @@ Public Class SelezionaValvola
         AppoggioFile = "chap0101.pdf"
         percorsoHTML = percorso & AppoggioFile
         ' The file name is fixed, so FileMode.Create makes every sheet overwrite the previous one.
-        Dim writer1 As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(document, New System.IO.FileStream(percorsoHTML, IO.FileMode.Create))
+        MyfileStream = New System.IO.FileStream(percorsoHTML, IO.FileMode.Create)
+        Dim writer1 As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(document, MyfileStream)
 
 
         document.Open()
@@ -976,6 +977,7 @@ Public Class SelezionaValvola
 
 
         document.Close()
+        MyfileStream.Close()
 
         ' The viewer reads the path from its shared field, so the field must be set before Show.
         Vedi_pdf.NomeFIlePdf = percorsoHTML

@@ -552,7 +552,7 @@ INSERT INTO M1I VALUES
 (55,552,'040','','Ø 40 mm'),
 (55,553,'050','','Ø 50 mm'),
 (55,554,'063','','Ø 63 mm'),
-(56,561,'','5,300,5','Corsa 5-300 mm per alesaggi 32-63'),
+(56,561,'0000','5,300,5','Corsa 5-300 mm per alesaggi 32-63'),
 (59,591,'A','','Ammortizzato'),
 (59,592,'N','','Non ammortizzato');
 INSERT INTO M1E VALUES
@@ -560,7 +560,7 @@ INSERT INTO M1E VALUES
 (55,552,'040','','Ø 40 mm'),
 (55,553,'050','','Ø 50 mm'),
 (55,554,'063','','Ø 63 mm'),
-(56,561,'','5,300,5','Stroke 5-300 mm per bore 32 to 63'),
+(56,561,'0000','5,300,5','Stroke 5-300 mm per bore 32 to 63'),
 (59,591,'A','','Cushioned'),
 (59,592,'N','','Not cushioned');
 INSERT INTO KLM VALUES
