@@ -175,7 +175,7 @@ Public Class SelezionaCilindro
             DataGridView1.Visible = True
             ' The added 30 leaves room for the column header, and the running height places the
             ' families section below this grid.
-            DataGridView1.Height = DataGridView1.Rows.GetRowsHeight(DataGridViewElementStates.Displayed) * DataGridView1.Rows.Count + 30 ' il +30 per l'header di colonna
+            DataGridView1.Height = DataGridView1.Rows.GetRowsHeight(DataGridViewElementStates.Visible) + 30 ' il +30 per l'header di colonna
             AltezzaDa = AltezzaDa + Label19.Height + DataGridView1.Height + 50
             DataGridView1.Columns(0).HeaderText = Traduci.DaiLingua(Traduci.Testo0085, "Seleziona cilindro")
             Dim copyImage As New DataGridViewImageColumn
@@ -209,7 +209,7 @@ Public Class SelezionaCilindro
 
 
             DataGridView2.Visible = True
-            DataGridView2.Height = DataGridView2.Rows.GetRowsHeight(DataGridViewElementStates.Displayed) * DataGridView2.Rows.Count + 20
+            DataGridView2.Height = DataGridView2.Rows.GetRowsHeight(DataGridViewElementStates.Visible) + 20
             Dim copyImage2 As New DataGridViewImageColumn
             copyImage2.Image = ImageList1.Images(1)
             copyImage2.HeaderText = Traduci.DaiLingua(Traduci.Testo0101, "Configuratore cilindro")
