@@ -77,6 +77,7 @@ Public Class SceltaComponentiTests
         Assert.Equal("VE52M-14", Griglia(0, 3).Value)
         Assert.Equal("Solenoid valve 5/2 single solenoid, ports G1/4, 24 V DC", Griglia(3, 3).Value)
         Assert.Equal("VE52M-14", ValveCatalog.CodiceValvolaSelezionata1)
+        Assert.Equal("Solenoid valve 5/2 single solenoid, ports G1/4, 24 V DC", ValveCatalog.DescrizioneValvolaSelezionata1)
         Assert.Equal("Solenoid valve 5/2 single solenoid, ports G1/4, 24 V DC", PerOffline.DescrizioneValvolaSelezionata1)
         Assert.False(Forma.Visible)
     End Sub
