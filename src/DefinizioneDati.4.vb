@@ -31,8 +31,79 @@ Partial Public Class DefinizioneDati
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        LeggiCampo(TextBox1, "Forza", ForzaEsterna)
+    End Sub
 
+    ''' <summary>
+    ''' Reads a text box typed in the unit in use of Grandezza into Campo, in the standard unit.
+    ''' Campo is first shown in the unit in use, so a lone minus sign leaves it as it was.
+    ''' </summary>
+    Private Sub LeggiCampo(ByVal Casella As TextBox, ByVal Grandezza As String, ByRef Campo As Single)
+        Dim Testo As String = Casella.Text
+        Dim Valore As Single
+        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaStandard(Grandezza), DaiUnitaInUso(Grandezza), Campo, Valore)
+        UniformaInput(Testo, Grandezza, Valore)
+        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaInUso(Grandezza), DaiUnitaStandard(Grandezza), Valore, Campo)
+    End Sub
 
+    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
+        LeggiCampo(TextBox2, "Corsa", Corsadilavoro)
+    End Sub
+
+    Private Sub TextBox3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox3.TextChanged
+        LeggiCampo(TextBox3, "Pressione", Pressionedialimentazione)
+    End Sub
+
+    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
+        LeggiCampo(TextBox4, "Lunghezza", Lunghezzatubicollegamento)
+    End Sub
+
+    Private Sub TextBox5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox5.TextChanged
+        LeggiCampo(TextBox5, "Massa", Massa)
+    End Sub
+
+    Private Sub TextBox6_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox6.TextChanged
+        LeggiCampo(TextBox6, "Angolo", AngoloALfa)
+    End Sub
+
+    ' The friction coefficient and the number of fittings have no unit.
+    Private Sub TextBox7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox7.TextChanged
+        LeggiCampo(TextBox7, "", Coefficientediattrito)
+    End Sub
+
+    Private Sub TextBox8_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox8.TextChanged
+        LeggiCampo(TextBox8, "", Numeroraccordicurvi)
+    End Sub
+
+    Private Sub TextBox9_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox9.TextChanged
+        LeggiCampo(TextBox9, "Velocità", VelocitaMassimaAmmessa)
+    End Sub
+
+    Private Sub TextBox10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox10.TextChanged
+        LeggiCampo(TextBox10, "Tempo", Tempoperunacorsa)
+    End Sub
+
+    ''' <summary>
+    ''' A bore chosen while "Definito" is checked is the bore the sizing must use. Clearing the
+    ''' list (no item selected) leaves the bore as it is.
+    ''' </summary>
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+        If RadioButton5.Checked And ComboBox1.SelectedIndex >= 0 Then CylinderSizer.AlesaggioCilindro = ComboBox1.SelectedItem
+    End Sub
+
+    ''' <summary>
+    ''' A friction line "id description coefficient" sets the index and the coefficient, the
+    ''' reverse of what Form1_Load does; the blank first line means no line is chosen.
+    ''' </summary>
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
+        Dim Riga As String
+        If ComboBox2.SelectedIndex = 0 Then IndiceCoefficienteDiAttrito = 0
+        If ComboBox2.SelectedIndex > 0 Then
+            Riga = Trim(ComboBox2.SelectedItem)
+            IndiceCoefficienteDiAttrito = Val(Riga)
+            Coefficientediattrito = Val(Replace(Mid(Riga, InStrRev(Riga, " ") + 1), ",", "."))
+            TextBox7.Text = Coefficientediattrito
+        End If
     End Sub
 
     Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick

@@ -119,7 +119,7 @@ Partial Public Class DefinizioneDati
 
     End Function
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim NumeroDiametri As Integer
         Dim VarDouble As Single

@@ -179,4 +179,26 @@ Partial Public Class DefinizioneDati
             CylinderSizer.CalcoloAlesaggioCilindro = 1
         End If
     End Sub
+
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        Me.Close()
+    End Sub
+
+    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+        Dim Dialogo As New OpenFileDialog
+        If Dialogo.ShowDialog() = DialogResult.OK Then ApriApplicazione(Dialogo.FileName)
+    End Sub
+
+    ''' <summary>
+    ''' Loads an application file into CylinderSizer, then shows its values as Form1_Load does.
+    ''' </summary>
+    Friend Sub ApriApplicazione(ByVal NomeFile As String)
+        GestFile.LeggiProgetto(NomeFile)
+        Form1_Load(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
+        Dim Dialogo As New SaveFileDialog
+        If Dialogo.ShowDialog() = DialogResult.OK Then GestFile.ScriviProgetto(Dialogo.FileName)
+    End Sub
 End Class
