@@ -1835,6 +1835,8 @@ Partial Public Class DefinizioneDati
 
                     Next SpinNew
                     DataGridView1.Visible = True
+                    ' The rows count as displayed only once the grid has been painted.
+                    DataGridView1.Refresh()
                     DataGridView1.Height = DataGridView1.Rows.GetRowsHeight(DataGridViewElementStates.Displayed) * DataGridView1.Rows.Count
                     ' imposto la Label e l'altezza Datagridview e verifico la successiva posizione
                     yTop = yTop + Label19.Height + DataGridView1.Height + 20
@@ -1867,6 +1869,8 @@ Partial Public Class DefinizioneDati
 
                     Next SpinNew
                     DataGridView2.Visible = True
+                    ' The rows count as displayed only once the grid has been painted.
+                    DataGridView2.Refresh()
                     DataGridView2.Height = DataGridView2.Rows.GetRowsHeight(DataGridViewElementStates.Displayed) * DataGridView2.Rows.Count + 20
 
                     ' Table 3 starts directly below table 2's grid. The extra 20 pixels in
@@ -1903,6 +1907,8 @@ Partial Public Class DefinizioneDati
 
                     Next SpinNew
                     DataGridView3.Visible = True
+                    ' The rows count as displayed only once the grid has been painted.
+                    DataGridView3.Refresh()
                     DataGridView3.Height = DataGridView3.Rows.GetRowsHeight(DataGridViewElementStates.Displayed) * DataGridView3.Rows.Count
 
                 End If

@@ -468,6 +468,7 @@ Partial Class DefinizioneDati
         '
         'Button2
         '
+        Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button2.UseVisualStyleBackColor = True
         Me.Button2.Visible = False
         Me.Button2.Location = New System.Drawing.Point(700, 360)
@@ -478,6 +479,7 @@ Partial Class DefinizioneDati
         '
         'Button3
         '
+        Me.Button3.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button3.UseVisualStyleBackColor = True
         Me.Button3.Visible = False
         Me.Button3.Location = New System.Drawing.Point(700, 385)
@@ -488,6 +490,7 @@ Partial Class DefinizioneDati
         '
         'Button4
         '
+        Me.Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button4.UseVisualStyleBackColor = True
         Me.Button4.Visible = False
         Me.Button4.Location = New System.Drawing.Point(700, 410)
@@ -498,6 +501,7 @@ Partial Class DefinizioneDati
         '
         'Button5
         '
+        Me.Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button5.UseVisualStyleBackColor = True
         Me.Button5.Visible = False
         Me.Button5.Location = New System.Drawing.Point(700, 435)
@@ -508,6 +512,7 @@ Partial Class DefinizioneDati
         '
         'Button6
         '
+        Me.Button6.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button6.UseVisualStyleBackColor = True
         Me.Button6.Visible = False
         Me.Button6.Location = New System.Drawing.Point(700, 460)
@@ -518,6 +523,7 @@ Partial Class DefinizioneDati
         '
         'Button7
         '
+        Me.Button7.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button7.UseVisualStyleBackColor = True
         Me.Button7.Visible = False
         Me.Button7.Location = New System.Drawing.Point(700, 485)
@@ -537,9 +543,7 @@ Partial Class DefinizioneDati
         '
         'DataGridView1
         '
-        Me.DataGridView1.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
-        Me.DataGridView1.ColumnHeadersVisible = False
-        Me.DataGridView1.RowHeadersVisible = False
+        Me.DataGridView1.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.DataGridView1.Location = New System.Drawing.Point(12, 350)
         Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.Size = New System.Drawing.Size(960, 24)
@@ -556,9 +560,7 @@ Partial Class DefinizioneDati
         '
         'DataGridView2
         '
-        Me.DataGridView2.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
-        Me.DataGridView2.ColumnHeadersVisible = False
-        Me.DataGridView2.RowHeadersVisible = False
+        Me.DataGridView2.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.DataGridView2.Location = New System.Drawing.Point(12, 410)
         Me.DataGridView2.Name = "DataGridView2"
         Me.DataGridView2.Size = New System.Drawing.Size(960, 24)
@@ -575,9 +577,7 @@ Partial Class DefinizioneDati
         '
         'DataGridView3
         '
-        Me.DataGridView3.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
-        Me.DataGridView3.ColumnHeadersVisible = False
-        Me.DataGridView3.RowHeadersVisible = False
+        Me.DataGridView3.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.DataGridView3.Location = New System.Drawing.Point(12, 470)
         Me.DataGridView3.Name = "DataGridView3"
         Me.DataGridView3.Size = New System.Drawing.Size(960, 24)
