@@ -2,31 +2,86 @@ Public Class DefinizioneDatiTests
 
     Private Forma As DefinizioneDati
 
+    ''' <summary>Opens the form on a new application, in the standard units, with no exhaust option.</summary>
     Public Sub New()
         Ambiente.Prepara()
         Dim Cultura As Globalization.NumberFormatInfo = Globalization.CultureInfo.CurrentCulture.NumberFormat
         CylinderSizer.SeparatoreDecimale = Cultura.NumberDecimalSeparator
         CylinderSizer.SeparatoreGruppo = Cultura.NumberGroupSeparator
         Unitamisura.AssegnaUnitaStandard()
-        CylinderSizer.VelocitaMassimaAmmessa = 1.5 'TMP
-        CylinderSizer.Coefficientediattrito = 0 'TMP
         Forma = New DefinizioneDati()
         Forma.Show()
+        Forma.MenuItem3.PerformClick()
     End Sub
 
-    ''' <summary>Types an application into the form, in the units in use.</summary>
-    Private Sub Digita(ByVal Forza As String, ByVal Corsa As String, ByVal Pressione As String, ByVal Tempo As String)
-        Forma.TextBox1.Text = Forza
-        Forma.TextBox2.Text = Corsa
-        Forma.TextBox3.Text = Pressione
-        Forma.TextBox4.Text = "1000"
-        Forma.TextBox5.Text = "10"
+    ''' <summary>
+    ''' 1000 N at 6 bar, no mass, 100 mm in 2 s: the minimum bore is the root of
+    ''' 40·1000/(π·(0.7·6 − 0.4)) = 57.9, so the 63 bore; no quick exhaust is needed, so no question.
+    ''' </summary>
+    Private Sub Dimensiona()
+        Forma.TextBox1.Text = "1000"
+        Forma.TextBox2.Text = "100"
+        Forma.TextBox3.Text = "6"
+        Forma.TextBox4.Text = "500"
+        Forma.TextBox5.Text = "0"
         Forma.TextBox6.Text = "0"
         Forma.TextBox7.Text = "0,1"
-        Forma.TextBox8.Text = "2"
-        Forma.TextBox9.Text = "1,5"
-        Forma.TextBox10.Text = Tempo
-        Forma.RadioButton1.Checked = True
+        Forma.TextBox8.Text = "0"
+        Forma.TextBox9.Text = "1"
+        Forma.TextBox10.Text = "2"
+        Forma.Button8.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub IlCalcoloRiempieLaTabellaEMostraIPulsantiDiScelta()
+        Dimensiona()
+        Assert.True(Forma.DataGridView1.Visible)
+        Assert.Equal("63", Forma.DataGridView1.Rows(4).Cells(1).Value)
+        Assert.True(Forma.DataGridView1.Height > 100)
+        Assert.True(Forma.Button2.Visible)
+        Assert.True(Forma.Button3.Visible)
+        Assert.False(Forma.DataGridView2.Visible)
+        Forma.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LaStampaScriveIlRapportoELoPassaAlVisore()
+        Dim Inizio As Date = Now.AddSeconds(-1)
+        Dimensiona()
+        Forma.MenuItem6.PerformClick()
+        Assert.True(File.GetLastWriteTime(Vedi_pdf.NomeFIlePdf) >= Inizio)
+        Assert.StartsWith("%PDF", File.ReadAllText(Vedi_pdf.NomeFIlePdf))
+        Application.OpenForms.OfType(Of Vedi_pdf)().First().Close()
+        Forma.Close()
+    End Sub
+
+    ''' <summary>
+    ''' "Salva applicazione" hands the chosen name to GestFile.ScriviProgetto and "Apri applicazione"
+    ''' to ApriApplicazione; the file dialogs in between are left out.
+    ''' </summary>
+    <Fact>
+    Public Sub UnApplicazioneSalvataTornaQuandoSiApre()
+        Dim Nome As String = Path.Combine(Path.GetTempPath(), "DefinizioneDatiTests.txt")
+        Forma.TextBox1.Text = "250"
+        Forma.TextBox3.Text = "5,5"
+        Forma.ComboBox2.SelectedIndex = 3
+        Forma.RadioButton5.Checked = True
+        Forma.ComboBox1.SelectedIndex = 7
+        GestFile.ScriviProgetto(Nome)
+        Forma.MenuItem3.PerformClick()
+        Assert.Equal("0", Forma.TextBox1.Text)
+        Assert.True(Forma.RadioButton1.Checked)
+        Assert.Equal(0.0F, CylinderSizer.AlesaggioCilindro)
+        Forma.ApriApplicazione(Nome)
+        File.Delete(Nome)
+        Assert.Equal("250", Forma.TextBox1.Text)
+        Assert.Equal(5.5F, CylinderSizer.Pressionedialimentazione)
+        Assert.Equal(3, Forma.ComboBox2.SelectedIndex)
+        Assert.Equal(CSng(Val(Mid(Forma.ComboBox2.Text, InStrRev(Forma.ComboBox2.Text, " ") + 1))), CylinderSizer.Coefficientediattrito)
+        Assert.True(Forma.RadioButton5.Checked)
+        Assert.Equal("40", Forma.ComboBox1.Text)
+        Assert.Equal(40.0F, CylinderSizer.AlesaggioCilindro)
+        Forma.Close()
     End Sub
 
     <Fact>
