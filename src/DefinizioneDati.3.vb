@@ -276,7 +276,8 @@ Partial Public Class DefinizioneDati
         ' FileMode.Create overwrites the previous run's report every time. The writer must be
         ' attached before doc.Open, and doc.Close below ends the PDF, which has to happen
         ' before the viewer receives the file name.
-        PdfWriter.GetInstance(doc, New FileStream(NomeFileInternoPdf, FileMode.Create))
+        Dim Flusso As New FileStream(NomeFileInternoPdf, FileMode.Create)
+        PdfWriter.GetInstance(doc, Flusso)
         doc.Open()
         iDecimaliForza = Unitamisura.DaiDecimaliUnita("Forza")
         iDecimaliCorsa = Unitamisura.DaiDecimaliUnita("Corsa")
@@ -1417,6 +1418,7 @@ Partial Public Class DefinizioneDati
                     ' Reached both with the tables written and when the flow check failed, in
                     ' which case only the header is in the file.
                     doc.Close()
+                    Flusso.Close()
                     ' The viewer receives the same full path the writer used.
                     Vedi_pdf.NomeFIlePdf = NomeFileInternoPdf
                     Vedi_pdf.Show()

@@ -682,9 +682,10 @@ Public Class SelezionaCilindro
             Else
                 PerOffline.ConAmmortizzoPerScelta = False
             End If
-            ' The flag and the chosen family are set before the configurator is shown, and it gets
-            ' the same calling grid.
+            ' The flags (a cylinder, not a group as SelezionaGruppo leaves them) and the chosen family
+            ' are set before the configurator is shown, and it gets the same calling grid.
             PerOffline.InSelezioneCilindro = True
+            PerOffline.InSelezioneGruppo = False
             PerSelezioneCilindro.FamigliaInEsame = ida
             SelArticoliVirtuale.FormCheMiHaApertoVir = FormCheMiHaAperto
             SelArticoliVirtuale.Show()

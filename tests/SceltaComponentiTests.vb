@@ -144,6 +144,8 @@ Public Class SceltaComponentiTests
     <Fact>
     Public Sub IlCodiceConfiguratoTornaAllaTabella()
         Dim Griglia As DataGridView = Risultati()
+        ' As a group component configured earlier in the session leaves it.
+        PerOffline.InSelezioneGruppo = True
         Dim Cilindri As SelezionaCilindro = ApriCilindri(Griglia, 32, 100)
         Clicca(Cilindri.DataGridView2, 1, 0)
         Dim Configuratore As SelArticoliVirtuale = Aperta(Of SelArticoliVirtuale)()
