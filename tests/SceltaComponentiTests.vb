@@ -82,6 +82,43 @@ Public Class SceltaComponentiTests
         Assert.False(Forma.Visible)
     End Sub
 
+    ''' <summary>
+    ''' From the sizing: its valve button opens the chooser, the valve chosen lands under "Valve
+    ''' selected" and the report prints it.
+    ''' </summary>
+    <Fact>
+    Public Sub LaValvolaSceltaTornaAlDimensionamentoEAlRapporto()
+        Dim Cultura As Globalization.NumberFormatInfo = Globalization.CultureInfo.CurrentCulture.NumberFormat
+        CylinderSizer.SeparatoreDecimale = Cultura.NumberDecimalSeparator
+        CylinderSizer.SeparatoreGruppo = Cultura.NumberGroupSeparator
+        Dim Forma As New DefinizioneDati()
+        Forma.Show()
+        Forma.MenuItem3.PerformClick()
+        Forma.TextBox1.Text = "1000"
+        Forma.TextBox2.Text = "100"
+        Forma.TextBox3.Text = "6"
+        Forma.TextBox4.Text = "500"
+        Forma.TextBox7.Text = "0,1"
+        Forma.TextBox9.Text = "1"
+        Forma.TextBox10.Text = "2"
+        Forma.Button8.PerformClick()
+        Forma.Button2.PerformClick()
+        Dim Valvole As SelezionaValvola = Aperta(Of SelezionaValvola)()
+        Valvole.Button1.PerformClick()
+        Clicca(Valvole.DataGridView1, 0, Colonna0(Valvole.DataGridView1).IndexOf("VE52M-14"))
+        Dim Riga As Integer = Colonna0(Forma.DataGridView1).IndexOf("Valve selected") + 1
+        Assert.Equal("VE52M-14", Forma.DataGridView1(0, Riga).Value)
+        Assert.Equal("Solenoid valve 5/2 single solenoid, ports G1/4, 24 V DC", Forma.DataGridView1(3, Riga).Value)
+
+        Forma.MenuItem6.PerformClick()
+        Dim Rapporto As New iTextSharp.text.pdf.PdfReader(Vedi_pdf.NomeFIlePdf)
+        Dim Testo As String = String.Concat(Enumerable.Range(1, Rapporto.NumberOfPages).Select(Function(n) Text.Encoding.ASCII.GetString(Rapporto.GetPageContent(n))))
+        Rapporto.Close()
+        Assert.Contains("(VE52M-14)", Testo)
+        Aperta(Of Vedi_pdf)().Close()
+        Forma.Close()
+    End Sub
+
     <Fact>
     Public Sub UnaSceltaRestringeLeAltreListe()
         Dim Forma As SelezionaValvola = ApriValvole(Risultati())
