@@ -272,7 +272,7 @@ Partial Public Class DefinizioneDati
         If CylinderSizer.AlesaggioCilindro <> 0 Then StringaEasySizer = " "
 
         NomeFilePdf = "chap0101.pdf"
-        NomeFileInternoPdf = StartupPath + NomeFilePdf
+        NomeFileInternoPdf = StartupPath + "\" + NomeFilePdf
         ' FileMode.Create overwrites the previous run's report every time. The writer must be
         ' attached before doc.Open, and doc.Close below ends the PDF, which has to happen
         ' before the viewer receives the file name.

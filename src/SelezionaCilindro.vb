@@ -366,7 +366,7 @@ Public Class SelezionaCilindro
 
         percorsopdf = "chap0101.pdf"
 
-        percorsopdf = DirectoryPDF + percorsopdf
+        percorsopdf = DirectoryPDF + "\" + percorsopdf
 
 
         ' FileMode.Create overwrites the previous sheet each time, so only the last printed

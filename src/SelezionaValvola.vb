@@ -828,7 +828,7 @@ Public Class SelezionaValvola
         AppoggioConnessione1.Close()
 
         AppoggioFile = "chap0101.pdf"
-        percorsoHTML = percorso & AppoggioFile
+        percorsoHTML = percorso & "\" & AppoggioFile
         ' The file name is fixed, so FileMode.Create makes every sheet overwrite the previous one.
         MyfileStream = New System.IO.FileStream(percorsoHTML, IO.FileMode.Create)
         Dim writer1 As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(document, MyfileStream)

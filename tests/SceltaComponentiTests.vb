@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The choosers opened from the sizing's result tables: valves (SelezionaValvola), cylinders
 ''' (SelezionaCilindro), the code configurator (SelArticoliVirtuale with SelValore) and the data
@@ -137,9 +135,9 @@ Public Class SceltaComponentiTests
         Forma.Button1.PerformClick()
         Dim Riga As Integer = Colonna0(Forma.DataGridView1).IndexOf("VE52M-14")
         Vedi_pdf.NomeFIlePdf = ""
-        If File.Exists(Application.StartupPath & "chap0101.pdf") Then File.Delete(Application.StartupPath & "chap0101.pdf")
+        If File.Exists(Application.StartupPath & "\chap0101.pdf") Then File.Delete(Application.StartupPath & "\chap0101.pdf")
         Clicca(Forma.DataGridView1, 4, Riga)
-        Assert.Equal(Application.StartupPath & "chap0101.pdf", Vedi_pdf.NomeFIlePdf)
+        Assert.Equal(Application.StartupPath & "\chap0101.pdf", Vedi_pdf.NomeFIlePdf)
         Assert.StartsWith("%PDF", File.ReadAllText(Vedi_pdf.NomeFIlePdf).Substring(0, 4))
         Aperta(Of Vedi_pdf)().Close()
         Forma.Close()
@@ -166,9 +164,9 @@ Public Class SceltaComponentiTests
         Assert.Equal({"CL50-200A"}, Colonna0(Forma.DataGridView1))
         Assert.Equal({"Configurable compact cylinders"}, Colonna0(Forma.DataGridView2))
 
-        File.Delete(Application.StartupPath & "chap0101.pdf")
+        File.Delete(Application.StartupPath & "\chap0101.pdf")
         Clicca(Forma.DataGridView1, 2, 0)
-        Assert.StartsWith("%PDF", File.ReadAllText(Application.StartupPath & "chap0101.pdf").Substring(0, 4))
+        Assert.StartsWith("%PDF", File.ReadAllText(Application.StartupPath & "\chap0101.pdf").Substring(0, 4))
         Aperta(Of Vedi_pdf)().Close()
 
         Clicca(Forma.DataGridView1, 0, 0)
