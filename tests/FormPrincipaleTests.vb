@@ -32,4 +32,19 @@ Public Class FormPrincipaleTests
         Unitamisura.AssegnaUnitaStandard()
     End Sub
 
+    <Fact>
+    Public Sub IlMenuApplicazioniApreIlDimensionamentoEAllaChiusuraTorna()
+        ' The program's default instance, the one DefinizioneDati hides on load.
+        Dim Forme As Object = GetType(FormPrincipale).Assembly.GetType("VBEasySizer.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim Principale As FormPrincipale = Forme.FormPrincipale
+        Principale.Show()
+        Principale.MenuAttuatori.PerformClick()
+        Dim Dimensionamento As Form = Application.OpenForms.OfType(Of DefinizioneDati)().Single()
+        Assert.True(Dimensionamento.Visible)
+        Assert.False(Principale.Visible)
+        Dimensionamento.Close()
+        Assert.True(Principale.Visible)
+        Principale.Close()
+    End Sub
+
 End Class
