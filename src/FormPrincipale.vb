@@ -22,18 +22,10 @@ Public Class FormPrincipale
             MenuUnita.MenuItems.Add(Unitamisura.UnitaStandard(Ctr, 0))
         Next
         For Ctr = 0 To Unitamisura.Conversioni.GetUpperBound(0)
-            MenuUnita.MenuItems(IndiceGrandezza(Unitamisura.Conversioni(Ctr, 0))).MenuItems.Add(Unitamisura.Conversioni(Ctr, 1), AddressOf MenuUnitaScelta_Click)
+            MenuUnita.MenuItems(Unitamisura.IndiceGrandezza(Unitamisura.Conversioni(Ctr, 0))).MenuItems.Add(Unitamisura.Conversioni(Ctr, 1), AddressOf MenuUnitaScelta_Click)
         Next
         MostraTesti()
     End Sub
-
-    Private Function IndiceGrandezza(ByVal Grandezza As String) As Integer
-        Dim Ctr As Integer
-        For Ctr = 0 To Unitamisura.UnitaStandard.GetUpperBound(0)
-            If Unitamisura.UnitaStandard(Ctr, 0) = Grandezza Then Return Ctr
-        Next
-        Return -1
-    End Function
 
     ''' <summary>Writes every caption in the language in use and ticks the units in use.</summary>
     Private Sub MostraTesti()

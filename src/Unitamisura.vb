@@ -36,7 +36,7 @@ Public Class Unitamisura
         Next
     End Sub
 
-    Private Shared Function IndiceGrandezza(ByVal Grandezza As String) As Integer
+    Public Shared Function IndiceGrandezza(ByVal Grandezza As String) As Integer
         Dim Ctr As Integer
         For Ctr = 0 To UnitaStandard.GetUpperBound(0)
             If UnitaStandard(Ctr, 0) = Grandezza Then Return Ctr
