@@ -47,16 +47,7 @@ Public Class FormBooster
     ''' quantity Unitamisura does not know (the volume) is taken as typed.
     ''' </summary>
     Private Function Leggi(ByVal Testo As String, ByVal Grandezza As String) As Single
-        Dim Risultato As Single
-        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaInUso(Grandezza), DaiUnitaStandard(Grandezza), Val(Replace(Testo, ",", ".")), Risultato)
-        Return Math.Round(Risultato, DaiDecimaliUnitaStandard(Grandezza))
-    End Function
-
-    ''' <summary>A value in the standard unit as text in the unit in use, without group separators.</summary>
-    Private Function Mostra(ByVal Valore As Single, ByVal Grandezza As String) As String
-        Dim Risultato As Single
-        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaStandard(Grandezza), DaiUnitaInUso(Grandezza), Valore, Risultato)
-        Return FormatNumber(Risultato, DaiDecimaliUnita(Grandezza), TriState.True, TriState.False, TriState.False)
+        Return Math.Round(LeggiInUso(Grandezza, Testo), DaiDecimaliUnitaStandard(Grandezza))
     End Function
 
     ''' <summary>Copies the typed values into BoosterClasse1.</summary>
@@ -72,16 +63,16 @@ Public Class FormBooster
 
     ''' <summary>Shows the values of BoosterClasse1, as after opening a file.</summary>
     Private Sub MostraDati()
-        TextBox1.Text = Mostra(BoosterClasse1.PressioneInIngresso, "Pressione")
-        TextBox2.Text = Mostra(BoosterClasse1.PressioneInUscita, "Pressione")
-        TextBox3.Text = Mostra(BoosterClasse1.PortataRichiesta, "Portata")
+        TextBox1.Text = MostraInUso("Pressione", BoosterClasse1.PressioneInIngresso)
+        TextBox2.Text = MostraInUso("Pressione", BoosterClasse1.PressioneInUscita)
+        TextBox3.Text = MostraInUso("Portata", BoosterClasse1.PortataRichiesta)
         ComboBox1.SelectedIndex = Array.IndexOf(Codici, BoosterClasse1.CodiceBooster)
-        TextBox4.Text = Mostra(BoosterClasse1.PressioneInUscitaIniziale, "Pressione")
-        TextBox5.Text = Mostra(BoosterClasse1.PressioneInUscitaFinale, "Pressione")
-        TextBox6.Text = Mostra(BoosterClasse1.VolumeDaRiempire, "Volume")
+        TextBox4.Text = MostraInUso("Pressione", BoosterClasse1.PressioneInUscitaIniziale)
+        TextBox5.Text = MostraInUso("Pressione", BoosterClasse1.PressioneInUscitaFinale)
+        TextBox6.Text = MostraInUso("Volume", BoosterClasse1.VolumeDaRiempire)
         DataGridView1.Rows.Clear()
         Label8.Text = DaiLingua(Testo0214, "Booster selezionato") & ": " & BoosterClasse1.CodiceBoosterScelto
-        Label16.Text = DaiLingua(Testo0205, "Tempo di riempimento") & ": " & Mostra(BoosterClasse1.TempoDiRiempimento, "Tempo") & " " & DaiUnitaInUso("Tempo")
+        Label16.Text = DaiLingua(Testo0205, "Tempo di riempimento") & ": " & MostraInUso("Tempo", BoosterClasse1.TempoDiRiempimento) & " " & DaiUnitaInUso("Tempo")
     End Sub
 
     ''' <summary>
@@ -116,7 +107,7 @@ Public Class FormBooster
         Passano = {BoosterClasse1.Booster9002100, BoosterClasse1.Booster9002200, BoosterClasse1.Booster9002300, BoosterClasse1.Booster9002600}
         Portate = {BoosterClasse1.Portata9002100, BoosterClasse1.Portata9002200, BoosterClasse1.Portata9002300, BoosterClasse1.Portata9002600}
         For Ctr = 0 To 3
-            If Passano(Ctr) Then DataGridView1.Rows.Add(Codici(Ctr), Descrizioni(Ctr), Mostra(Portate(Ctr), "Portata"))
+            If Passano(Ctr) Then DataGridView1.Rows.Add(Codici(Ctr), Descrizioni(Ctr), MostraInUso("Portata", Portate(Ctr)))
         Next
         If DataGridView1.Rows.Count = 0 Then Return DaiLingua(Testo0180, "Non si trovano booster che soddisfano alle richieste.")
         Return ""
@@ -132,7 +123,7 @@ Public Class FormBooster
         BoosterClasse1.TipoDiCalcolo = 1
         LeggiDati()
         BoosterClasse1.TempoDiRiempimento = DaiTempo(BoosterClasse1.CodiceBooster)
-        Label16.Text = DaiLingua(Testo0205, "Tempo di riempimento") & ": " & Mostra(BoosterClasse1.TempoDiRiempimento, "Tempo") & " " & DaiUnitaInUso("Tempo")
+        Label16.Text = DaiLingua(Testo0205, "Tempo di riempimento") & ": " & MostraInUso("Tempo", BoosterClasse1.TempoDiRiempimento) & " " & DaiUnitaInUso("Tempo")
     End Sub
 
     ''' <summary>Keeps the booster of the selected row, and offers it for the filling time.</summary>

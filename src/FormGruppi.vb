@@ -48,38 +48,19 @@ Public Class FormGruppi
     ''' composition.
     ''' </summary>
     Private Sub MostraDati()
-        MostraValore(TextBox1, "Pressione", PressioneDiLinea)
-        MostraValore(TextBox2, "Pressione", PressioneAValle)
-        MostraValore(TextBox3, "Portata", PortataErogataGruppi)
-        MostraValore(TextBox4, "Lunghezza", LunghezzaTubiGruppi)
+        TextBox1.Text = MostraInUso("Pressione", PressioneDiLinea)
+        TextBox2.Text = MostraInUso("Pressione", PressioneAValle)
+        TextBox3.Text = MostraInUso("Portata", PortataErogataGruppi)
+        TextBox4.Text = MostraInUso("Lunghezza", LunghezzaTubiGruppi)
         TextBox5.Text = NumeroRaccordiGruppi
         MostraComposizione()
     End Sub
 
-    Private Sub MostraValore(ByVal Casella As TextBox, ByVal Grandezza As String, ByVal Valore As Single)
-        Dim Risultato As Single
-        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaStandard(Grandezza), DaiUnitaInUso(Grandezza), Valore, Risultato)
-        Casella.Text = FormatNumber(Risultato, DaiDecimaliUnita(Grandezza), TriState.True, TriState.False, TriState.False)
-    End Sub
-
-    ''' <summary>
-    ''' Reads a text box in the unit in use and returns the value in the standard unit. Either "."
-    ''' or "," is read as the decimal mark; an empty box counts as 0.
-    ''' </summary>
-    Private Function LeggiValore(ByVal Casella As TextBox, ByVal Grandezza As String) As Single
-        Dim Testo As String = Casella.Text
-        Dim Risultato As Single
-        If Testo = "" Then Testo = "0"
-        Testo = Replace(Replace(Testo, ".", SeparatoreDecimale), ",", SeparatoreDecimale)
-        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaInUso(Grandezza), DaiUnitaStandard(Grandezza), CSng(Testo), Risultato)
-        Return Risultato
-    End Function
-
     Private Sub LeggiDati()
-        PressioneDiLinea = LeggiValore(TextBox1, "Pressione")
-        PressioneAValle = LeggiValore(TextBox2, "Pressione")
-        PortataErogataGruppi = LeggiValore(TextBox3, "Portata")
-        LunghezzaTubiGruppi = LeggiValore(TextBox4, "Lunghezza")
+        PressioneDiLinea = LeggiInUso("Pressione", TextBox1.Text)
+        PressioneAValle = LeggiInUso("Pressione", TextBox2.Text)
+        PortataErogataGruppi = LeggiInUso("Portata", TextBox3.Text)
+        LunghezzaTubiGruppi = LeggiInUso("Lunghezza", TextBox4.Text)
         NumeroRaccordiGruppi = Int(Val(TextBox5.Text))
     End Sub
 

@@ -36,25 +36,11 @@ Public Class FormSerbatoi
         MostraDati()
     End Sub
 
-    ''' <summary>A value in standard units as text in the unit in use.</summary>
-    Private Function Mostra(ByVal Grandezza As String, ByVal Valore As Single) As String
-        Dim Risultato As Single
-        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaStandard(Grandezza), DaiUnitaInUso(Grandezza), Valore, Risultato)
-        Return FormatNumber(Risultato, DaiDecimaliUnita(Grandezza), TriState.True, TriState.False, TriState.False)
-    End Function
-
-    ''' <summary>Typed text in the unit in use as a value in standard units; "." and "," both mark decimals.</summary>
-    Private Function Leggi(ByVal Grandezza As String, ByVal Testo As String) As Single
-        Dim Risultato As Single
-        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaInUso(Grandezza), DaiUnitaStandard(Grandezza), Val(Replace(Testo, ",", ".")), Risultato)
-        Return Risultato
-    End Function
-
     Private Sub MostraDati()
-        TextBox1.Text = Mostra("Pressione", SerbatoiClasse1.PressioneInizialeInput)
-        TextBox2.Text = Mostra("Pressione", SerbatoiClasse1.PressioneFinaleAccettabileInput)
-        TextBox3.Text = Mostra("Diametro", SerbatoiClasse1.AlesaggioCIlindro)
-        TextBox4.Text = Mostra("Corsa", SerbatoiClasse1.CorsaCilindro)
+        TextBox1.Text = MostraInUso("Pressione", SerbatoiClasse1.PressioneInizialeInput)
+        TextBox2.Text = MostraInUso("Pressione", SerbatoiClasse1.PressioneFinaleAccettabileInput)
+        TextBox3.Text = MostraInUso("Diametro", SerbatoiClasse1.AlesaggioCIlindro)
+        TextBox4.Text = MostraInUso("Corsa", SerbatoiClasse1.CorsaCilindro)
         ComboBox1.SelectedIndex = Math.Max(0, ComboBox1.FindStringExact(CStr(SerbatoiClasse1.AlesaggioSerbatoio)))
         TextBox5.Text = FormatNumber(SerbatoiClasse1.VolumeSerbatoio, 2, TriState.True, TriState.False, TriState.False)
         TextBox6.Text = ""
@@ -63,10 +49,10 @@ Public Class FormSerbatoi
 
     ''' <summary>The volume is an input only when the length is worked out from it.</summary>
     Private Sub LeggiDati()
-        SerbatoiClasse1.PressioneInizialeInput = Leggi("Pressione", TextBox1.Text)
-        SerbatoiClasse1.PressioneFinaleAccettabileInput = Leggi("Pressione", TextBox2.Text)
-        SerbatoiClasse1.AlesaggioCIlindro = Leggi("Diametro", TextBox3.Text)
-        SerbatoiClasse1.CorsaCilindro = Leggi("Corsa", TextBox4.Text)
+        SerbatoiClasse1.PressioneInizialeInput = LeggiInUso("Pressione", TextBox1.Text)
+        SerbatoiClasse1.PressioneFinaleAccettabileInput = LeggiInUso("Pressione", TextBox2.Text)
+        SerbatoiClasse1.AlesaggioCIlindro = LeggiInUso("Diametro", TextBox3.Text)
+        SerbatoiClasse1.CorsaCilindro = LeggiInUso("Corsa", TextBox4.Text)
         SerbatoiClasse1.AlesaggioSerbatoio = Val(ComboBox1.Text)
         If SerbatoiClasse1.TipoDiCalcolo = 2 Then SerbatoiClasse1.VolumeSerbatoio = Val(Replace(TextBox5.Text, ",", "."))
     End Sub
@@ -101,7 +87,7 @@ Public Class FormSerbatoi
         SerbatoiClasse1.CodiceSerbatoio = SerbatoiClasse1.EstraiCodice()
         If SerbatoiClasse1.CodiceSerbatoio = "Error" Then Return DaiLingua(Testo0232, "Lunghezza non ammissibile")
 
-        TextBox6.Text = Mostra("Lunghezza", SerbatoiClasse1.LunghezzaSerbatoio)
+        TextBox6.Text = MostraInUso("Lunghezza", SerbatoiClasse1.LunghezzaSerbatoio)
         TextBox7.Text = SerbatoiClasse1.CodiceSerbatoio
         Return ""
     End Function

@@ -96,6 +96,20 @@ Public Class Unitamisura
         End If
     End Sub
 
+    ''' <summary>A value in standard units as text in the unit in use, with its decimals and no group separators.</summary>
+    Public Shared Function MostraInUso(ByVal Grandezza As String, ByVal Valore As Single) As String
+        Dim Risultato As Single
+        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaStandard(Grandezza), DaiUnitaInUso(Grandezza), Valore, Risultato)
+        Return FormatNumber(Risultato, DaiDecimaliUnita(Grandezza), TriState.True, TriState.False, TriState.False)
+    End Function
+
+    ''' <summary>Text typed in the unit in use as a value in standard units; "." and "," both mark decimals, empty is 0.</summary>
+    Public Shared Function LeggiInUso(ByVal Grandezza As String, ByVal Testo As String) As Single
+        Dim Risultato As Single
+        ConvertiUnitaDiMIsura(Grandezza, DaiUnitaInUso(Grandezza), DaiUnitaStandard(Grandezza), Val(Replace(Testo, ",", ".")), Risultato)
+        Return Risultato
+    End Function
+
     ''' <summary>
     ''' Whether a value in standard units is one the sizing formulas can take: pressure above
     ''' 0.4/0.7 bar (CylinderSizer.CalcolaDiametroMinimo), stroke time above 0.12 s (the peak flow
