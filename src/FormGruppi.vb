@@ -139,7 +139,6 @@ Public Class FormGruppi
     ''' into.
     ''' </summary>
     Private Sub MostraRisultati()
-        Dim Tubo As Single
         Label10.Text = DaiLingua(Testo0130, "Impiegare uno dei seguenti gruppi con relativo tubo, nella taglia indicata o in una taglia più grande")
         Column1.HeaderText = DaiLingua(Testo0147, "Gruppo")
         Column2.HeaderText = DaiLingua(Testo0154, "Taglia")
@@ -147,9 +146,8 @@ Public Class FormGruppi
         DataGridView1.RowCount = 1
         If NumeroRisultati = 0 Then DataGridView1.Rows.Add(DaiLingua(Testo0220, "Nessuna"), "", "")
         For i As Integer = 1 To NumeroRisultati
-            ConvertiUnitaDiMIsura("Diametro", DaiUnitaStandard("Diametro"), DaiUnitaInUso("Diametro"), TubiRisultanti(i), Tubo)
             DataGridView1.Rows.Add(GruppiRisultanti(i), FamiglieRisultanti(i), DaiLingua(Testo0133, "tubo diametro interno ") & _
-                                   FormatNumber(Tubo, DaiDecimaliUnita("Diametro"), TriState.True, TriState.False, TriState.False) & " " & DaiUnitaInUso("Diametro"))
+                                   MostraInUso("Diametro", TubiRisultanti(i)) & " " & DaiUnitaInUso("Diametro"))
             DataGridView1.Rows(i - 1).HeaderCell.Value = DaiLingua(Testo0134, "Alternativa") & " " & i
         Next
         Label10.Visible = True
