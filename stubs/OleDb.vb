@@ -43,7 +43,7 @@ Namespace Global.System.Data.OleDb
             Dim FileSql As String = IO.Path.ChangeExtension(IO.Path.GetFullPath(Sorgente), ".sql")
             SyncLock Database
                 If Not Database.ContainsKey(FileSql) Then
-                    If Not IO.File.Exists(FileSql) Then Throw New OleDbException("Could not find file '" & Sorgente & "'.")
+                    If Not IO.File.Exists(FileSql) Then Throw New IO.FileNotFoundException("Could not find file '" & Sorgente & "'.")
                     SqliteFunction.RegisterFunction(GetType(FunzioneCsng))
                     Dim Nuova As New SqliteConnection("Data Source=:memory:;Version=3")
                     Nuova.Open()
@@ -73,13 +73,6 @@ Namespace Global.System.Data.OleDb
             Close()
         End Sub
 
-    End Class
-
-    Public Class OleDbException
-        Inherits Exception
-        Public Sub New(ByVal message As String)
-            MyBase.New(message)
-        End Sub
     End Class
 
     Public Class OleDbParameter
