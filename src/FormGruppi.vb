@@ -172,7 +172,12 @@ Public Class FormGruppi
         For i As Integer = 1 To Slot
             Riga(2 + i) = DaiLingua(Testo0224, "Seleziona") & " " & ComposizioneGruppo(i)
         Next
-        GruppiClasse2.GruppoScelto = ""
+        ' A new selection starts with no picks of an earlier one.
+        GruppiClasse2.GruppoScelto = "" : GruppiClasse2.FamigliaScelta = ""
+        Comp1Scelto = "" : Comp2Scelto = "" : Comp3Scelto = "" : Comp4Scelto = "" : Comp5Scelto = "" : Comp6Scelto = "" : Comp7Scelto = "" : Comp8Scelto = "" : Comp9Scelto = "" : Comp10Scelto = ""
+        DescComp1Scelto = "" : DescComp2Scelto = "" : DescComp3Scelto = "" : DescComp4Scelto = "" : DescComp5Scelto = "" : DescComp6Scelto = "" : DescComp7Scelto = "" : DescComp8Scelto = "" : DescComp9Scelto = "" : DescComp10Scelto = ""
+        CodiceCompSelezionato1 = "" : CodiceCompSelezionato2 = "" : CodiceCompSelezionato3 = "" : CodiceCompSelezionato4 = "" : CodiceCompSelezionato5 = "" : CodiceCompSelezionato6 = "" : CodiceCompSelezionato7 = "" : CodiceCompSelezionato8 = "" : CodiceCompSelezionato9 = "" : CodiceCompSelezionato10 = ""
+        DescrizioneCompSelezionato1 = "" : DescrizioneCompSelezionato2 = "" : DescrizioneCompSelezionato3 = "" : DescrizioneCompSelezionato4 = "" : DescrizioneCompSelezionato5 = "" : DescrizioneCompSelezionato6 = "" : DescrizioneCompSelezionato7 = "" : DescrizioneCompSelezionato8 = "" : DescrizioneCompSelezionato9 = "" : DescrizioneCompSelezionato10 = ""
         SelezionaGruppo.DataGridView1.RowCount = 1
         SelezionaGruppo.DataGridView1.ColumnCount = 3 + Slot
         SelezionaGruppo.DataGridView1.Rows.Add(Riga)

@@ -50,7 +50,7 @@ Partial Class SelezionaGruppo
         Me.Label19.Name = "Label19"
         Me.Label19.Size = New System.Drawing.Size(860, 25)
         Me.Label19.TabIndex = 0
-        Me.Label19.Text = "Label19"
+        Me.Label19.Text = ""
         '
         'DataGridView1
         '

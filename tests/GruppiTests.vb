@@ -135,4 +135,28 @@ Public Class GruppiTests
         Forma.Close()
     End Sub
 
+    <Fact>
+    Public Sub UnaNuovaSelezioneNonTieneLaSceltaDiUnAltroGruppo()
+        Forma.Button2.PerformClick()
+        Forma.Button4.PerformClick()
+        Richiesta("7", "6", "100")
+        Forma.Button12.PerformClick()
+        Forma.Button13.PerformClick()
+        Dim Selezione As SelezionaGruppo = Application.OpenForms.OfType(Of SelezionaGruppo)().Single()
+        Dim Modulare As Integer = If(CStr(Selezione.DataGridView1.Item(0, 1).Value) = "Modulare", 1, 2)
+        SelezionaGruppoTests.Clic(Selezione.DataGridView1, 3, Modulare)
+        SelezionaGruppoTests.Clic(Selezione.DataGridView2, 0, 2)
+        Dim Scelto As String = CStr(Selezione.DataGridView1.Item(3, 1).Value)
+        Selezione.MenuItem1.PerformClick()
+
+        Forma.Button13.PerformClick()
+        Selezione = Application.OpenForms.OfType(Of SelezionaGruppo)().Single()
+        SelezionaGruppoTests.Clic(Selezione.DataGridView1, 3, 3 - Modulare)
+        Assert.Equal("Compatto", Selezione.DataGridView1.Item(0, 1).Value)
+        Assert.Equal("FR", Selezione.DataGridView1.Item(3, 1).Value)
+        Assert.DoesNotContain(Scelto, Enumerable.Range(0, Selezione.DataGridView2.RowCount).Select(Function(r) CStr(Selezione.DataGridView2.Item(0, r).Value)))
+        Selezione.Close()
+        Forma.Close()
+    End Sub
+
 End Class

@@ -24,7 +24,7 @@ Public Class SelezionaGruppoTests
     End Function
 
     ''' <summary>A user's click on a cell: the grid raises CellContentClick.</summary>
-    Private Shared Sub Clic(Griglia As DataGridView, Colonna As Integer, Riga As Integer)
+    Friend Shared Sub Clic(Griglia As DataGridView, Colonna As Integer, Riga As Integer)
         GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Griglia, {New DataGridViewCellEventArgs(Colonna, Riga)})
     End Sub
 
