@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Start form: sets the number separators and the units in use, then offers the applications,
-''' the language, the units, the help and the exit. DefinizioneDati hides it while it is open.
+''' the language, the units, the help and the exit. It is hidden while an application is open.
 ''' </summary>
 Public Class FormPrincipale
 
@@ -75,16 +75,26 @@ Public Class FormPrincipale
         MostraTesti()
     End Sub
 
+    ''' <summary>
+    ''' The group, tank and booster forms read and show the units in use, so this form, with its
+    ''' unit menu, is hidden while one is open, as DefinizioneDati does.
+    ''' </summary>
+    Private Sub ApriApplicazione(ByVal Applicazione As Form)
+        AddHandler Applicazione.FormClosed, AddressOf ApplicazioneChiusa
+        Me.Hide()
+        Applicazione.Show()
+    End Sub
+
     Private Sub MenuGruppi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuGruppi.Click
-        FormGruppi.Show()
+        ApriApplicazione(FormGruppi)
     End Sub
 
     Private Sub MenuSerbatoio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSerbatoio.Click
-        FormSerbatoi.Show()
+        ApriApplicazione(FormSerbatoi)
     End Sub
 
     Private Sub MenuBooster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBooster.Click
-        FormBooster.Show()
+        ApriApplicazione(FormBooster)
     End Sub
 
     Private Sub MenuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuHelp.Click

@@ -47,4 +47,19 @@ Public Class FormPrincipaleTests
         Principale.Close()
     End Sub
 
+    <Fact>
+    Public Sub GruppiSerbatoioEBoosterNascondonoIlMenuDelleUnitaFinoAllaChiusura()
+        Dim Forme As Object = GetType(FormPrincipale).Assembly.GetType("VBEasySizer.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim Principale As FormPrincipale = Forme.FormPrincipale
+        Principale.Show()
+        For Each Voce As MenuItem In {Principale.MenuGruppi, Principale.MenuSerbatoio, Principale.MenuBooster}
+            Voce.PerformClick()
+            Dim Applicazione As Form = Application.OpenForms.Cast(Of Form)().Single(Function(Aperta) Aperta.Visible)
+            Assert.False(Principale.Visible)
+            Applicazione.Close()
+            Assert.True(Principale.Visible)
+        Next
+        Principale.Close()
+    End Sub
+
 End Class

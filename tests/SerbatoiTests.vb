@@ -100,4 +100,33 @@ Public Class SerbatoiTests
         File.Delete(Percorso)
     End Sub
 
+    ''' <summary>A file saved in mm, opened with bore and stroke in inches and the length in metres.</summary>
+    <Fact>
+    Public Sub UnFileInMmSiRiapreUgualeInPollici()
+        Dim Form As FormSerbatoi = ApriForm()
+        Dim Percorso As String = Path.Combine(Path.GetTempPath(), "SerbatoiPollici.txt")
+        Form.TextBox1.Text = "7"
+        Form.TextBox2.Text = "5"
+        Form.TextBox3.Text = "100"
+        Form.TextBox4.Text = "500"
+        Form.ComboBox1.SelectedItem = "125"
+        Form.Button1.PerformClick()
+        Form.SalvaSerbatoio(Percorso)
+        Form.Close()
+
+        Form = ApriForm(9, "in")
+        Unitamisura.UnitaInUso(1, 1) = "in"
+        Unitamisura.UnitaInUso(3, 1) = "m"
+        Form.ApriSerbatoio(Percorso)
+        Assert.Equal("3.94", Replace(Form.TextBox3.Text, ",", "."))
+        Assert.Equal("128B125A890OP", Form.TextBox7.Text)
+        Form.SalvaSerbatoio(Percorso)
+        Dim Righe() As String = File.ReadAllLines(Percorso)
+        Assert.Equal(100.0, Val(Replace(Righe(8), ",", ".")))
+        Assert.Equal(500.0, Val(Replace(Righe(10), ",", ".")))
+        Form.Close()
+        File.Delete(Percorso)
+        Unitamisura.AssegnaUnitaStandard()
+    End Sub
+
 End Class
