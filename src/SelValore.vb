@@ -454,6 +454,8 @@ Public Class SelValore
         ' Caricare contenuto del combo
         '-------------------------------------------------------------------------------------------
         FillCombo()
+        ' Once more after Mono has scaled the form and its controls for its default font.
+        SelValore_Resize(Me, EventArgs.Empty)
     End Sub
 
     Private Sub Titolo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Titolo.Click

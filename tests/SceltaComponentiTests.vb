@@ -229,4 +229,21 @@ Public Class SceltaComponentiTests
         Valori.Close()
     End Sub
 
+    ''' <summary>Mono scales the dialogs for its own default font; their buttons and list must stay in the window.</summary>
+    <Fact>
+    Public Sub IDialoghiDeiValoriTengonoIBottoniNellaFinestra()
+        Dim Dato As New ModuloDb.Config()
+        Dato.SERIE.ID = 21
+        Dato.PARAMETRO(1).ID = 118
+        Dato.GENERALE.IDparametro = 118
+        Dim Numero As New InputValore With {.min = 10, .max = 500, .step0 = 10}
+        For Each Dialogo As Form In {New SelValore(Dato), Numero}
+            Dialogo.Show()
+            For Each Controllo As Control In {"BTNconferma", "BTNannulla", "List"}.SelectMany(Function(Nome) Dialogo.Controls.Find(Nome, False))
+                Assert.True(Dialogo.ClientRectangle.Contains(Controllo.Bounds), Dialogo.Name & "." & Controllo.Name & " " & Controllo.Bounds.ToString() & " in " & Dialogo.ClientSize.ToString())
+            Next
+            Dialogo.Close()
+        Next
+    End Sub
+
 End Class
