@@ -417,10 +417,11 @@ Partial Public Class DefinizioneDati
     End Sub
 
     ''' <summary>
-    ''' Copies the exhaust choice as it stands when focus enters the group. Both flags are cleared
-    ''' first, so an option that is no longer checked does not stay set.
+    ''' Copies the exhaust choice as it stands when focus enters the group, and after a click on one
+    ''' of its radio buttons has checked it. Both flags are cleared first, so an option that is no
+    ''' longer checked does not stay set.
     ''' </summary>
-    Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter
+    Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter, RadioButton2.Click, RadioButton3.Click, RadioButton4.Click
 
         PresenzaScaricoConvogliato = False
         ValvolaScaricoRapido = False

@@ -109,4 +109,21 @@ Public Class DefinizioneDatiTests
         Forma.Close()
     End Sub
 
+    <Fact>
+    Public Sub LoScaricoCliccatoVaNelFileETornaQuandoSiApre()
+        Dim Nome As String = Path.Combine(Path.GetTempPath(), "DefinizioneDatiScarico.txt")
+        For Each Scelta As RadioButton In {Forma.RadioButton2, Forma.RadioButton3, Forma.RadioButton4}
+            Scelta.PerformClick()
+            GestFile.ScriviProgetto(Nome)
+            Dim Righe As List(Of String) = File.ReadAllLines(Nome).ToList()
+            Assert.Equal(CStr(Scelta Is Forma.RadioButton2), Righe(Righe.IndexOf("Scarico convogliato") + 1))
+            Assert.Equal(CStr(Scelta Is Forma.RadioButton3), Righe(Righe.IndexOf("Scarico rapido") + 1))
+            Forma.MenuItem3.PerformClick()
+            Forma.ApriApplicazione(Nome)
+            Assert.True(Scelta.Checked)
+        Next
+        File.Delete(Nome)
+        Forma.Close()
+    End Sub
+
 End Class
