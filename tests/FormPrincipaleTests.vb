@@ -53,8 +53,9 @@ Public Class FormPrincipaleTests
         Dim Principale As FormPrincipale = Forme.FormPrincipale
         Principale.Show()
         For Each Voce As MenuItem In {Principale.MenuGruppi, Principale.MenuSerbatoio, Principale.MenuBooster}
+            Dim Prima As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
             Voce.PerformClick()
-            Dim Applicazione As Form = Application.OpenForms.Cast(Of Form)().Single(Function(Aperta) Aperta.Visible)
+            Dim Applicazione As Form = Application.OpenForms.Cast(Of Form)().Except(Prima).Single()
             Assert.False(Principale.Visible)
             Applicazione.Close()
             Assert.True(Principale.Visible)
