@@ -40,25 +40,15 @@ Public Class FormBooster
         MostraDati()
     End Sub
 
-    ''' <summary>
-    ''' A typed value in the unit in use of Grandezza, returned in the standard unit and rounded to
-    ''' the standard unit's decimals (VerificaPortata matches the inlet pressure exactly, so 58 psi
-    ''' must come back as 4 bar, not 3.99896). Either decimal mark is read; empty text is 0. A
-    ''' quantity Unitamisura does not know (the volume) is taken as typed.
-    ''' </summary>
-    Private Function Leggi(ByVal Testo As String, ByVal Grandezza As String) As Single
-        Return Math.Round(LeggiInUso(Grandezza, Testo), DaiDecimaliUnitaStandard(Grandezza))
-    End Function
-
     ''' <summary>Copies the typed values into BoosterClasse1.</summary>
     Private Sub LeggiDati()
-        BoosterClasse1.PressioneInIngresso = Leggi(TextBox1.Text, "Pressione")
-        BoosterClasse1.PressioneInUscita = Leggi(TextBox2.Text, "Pressione")
-        BoosterClasse1.PortataRichiesta = Leggi(TextBox3.Text, "Portata")
+        BoosterClasse1.PressioneInIngresso = LeggiInUsoArrotondato("Pressione", TextBox1.Text)
+        BoosterClasse1.PressioneInUscita = LeggiInUsoArrotondato("Pressione", TextBox2.Text)
+        BoosterClasse1.PortataRichiesta = LeggiInUsoArrotondato("Portata", TextBox3.Text)
         BoosterClasse1.CodiceBooster = ComboBox1.Text
-        BoosterClasse1.PressioneInUscitaIniziale = Leggi(TextBox4.Text, "Pressione")
-        BoosterClasse1.PressioneInUscitaFinale = Leggi(TextBox5.Text, "Pressione")
-        BoosterClasse1.VolumeDaRiempire = Leggi(TextBox6.Text, "Volume")
+        BoosterClasse1.PressioneInUscitaIniziale = LeggiInUsoArrotondato("Pressione", TextBox4.Text)
+        BoosterClasse1.PressioneInUscitaFinale = LeggiInUsoArrotondato("Pressione", TextBox5.Text)
+        BoosterClasse1.VolumeDaRiempire = LeggiInUsoArrotondato("Volume", TextBox6.Text)
     End Sub
 
     ''' <summary>Shows the values of BoosterClasse1, as after opening a file.</summary>

@@ -64,10 +64,8 @@ Public Class FormPrincipale
         MostraTesti()
     End Sub
 
-    ''' <summary>DefinizioneDati hides this form on load; it comes back when that form closes.</summary>
     Private Sub MenuAttuatori_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuAttuatori.Click
-        AddHandler DefinizioneDati.FormClosed, AddressOf ApplicazioneChiusa
-        DefinizioneDati.Show()
+        ApriApplicazione(DefinizioneDati)
     End Sub
 
     Private Sub ApplicazioneChiusa(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -76,8 +74,8 @@ Public Class FormPrincipale
     End Sub
 
     ''' <summary>
-    ''' The group, tank and booster forms read and show the units in use, so this form, with its
-    ''' unit menu, is hidden while one is open, as DefinizioneDati does.
+    ''' The applications read and show the units in use, so this form, with its unit menu, is hidden
+    ''' while one is open (DefinizioneDati also hides it on load); it comes back when that one closes.
     ''' </summary>
     Private Sub ApriApplicazione(ByVal Applicazione As Form)
         AddHandler Applicazione.FormClosed, AddressOf ApplicazioneChiusa

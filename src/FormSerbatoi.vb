@@ -52,10 +52,10 @@ Public Class FormSerbatoi
     ''' standard unit's decimals, so values shown rounded in other units read back as they were.
     ''' </summary>
     Private Sub LeggiDati()
-        SerbatoiClasse1.PressioneInizialeInput = Math.Round(LeggiInUso("Pressione", TextBox1.Text), DaiDecimaliUnitaStandard("Pressione"))
-        SerbatoiClasse1.PressioneFinaleAccettabileInput = Math.Round(LeggiInUso("Pressione", TextBox2.Text), DaiDecimaliUnitaStandard("Pressione"))
-        SerbatoiClasse1.AlesaggioCIlindro = Math.Round(LeggiInUso("Diametro", TextBox3.Text), DaiDecimaliUnitaStandard("Diametro"))
-        SerbatoiClasse1.CorsaCilindro = Math.Round(LeggiInUso("Corsa", TextBox4.Text), DaiDecimaliUnitaStandard("Corsa"))
+        SerbatoiClasse1.PressioneInizialeInput = LeggiInUsoArrotondato("Pressione", TextBox1.Text)
+        SerbatoiClasse1.PressioneFinaleAccettabileInput = LeggiInUsoArrotondato("Pressione", TextBox2.Text)
+        SerbatoiClasse1.AlesaggioCIlindro = LeggiInUsoArrotondato("Diametro", TextBox3.Text)
+        SerbatoiClasse1.CorsaCilindro = LeggiInUsoArrotondato("Corsa", TextBox4.Text)
         SerbatoiClasse1.AlesaggioSerbatoio = Val(ComboBox1.Text)
         If SerbatoiClasse1.TipoDiCalcolo = 2 Then SerbatoiClasse1.VolumeSerbatoio = Val(Replace(TextBox5.Text, ",", "."))
     End Sub

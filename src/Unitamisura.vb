@@ -111,6 +111,16 @@ Public Class Unitamisura
     End Function
 
     ''' <summary>
+    ''' LeggiInUso rounded to the standard unit's decimals, so a value shown rounded in another unit
+    ''' reads back as it was (BoosterClasse1.VerificaPortata matches the inlet pressure exactly, so
+    ''' 58 psi must come back as 4 bar, not 3.99896). A quantity not known here (the volume) is
+    ''' taken as typed, to 2 decimals.
+    ''' </summary>
+    Public Shared Function LeggiInUsoArrotondato(ByVal Grandezza As String, ByVal Testo As String) As Single
+        Return Math.Round(LeggiInUso(Grandezza, Testo), DaiDecimaliUnitaStandard(Grandezza))
+    End Function
+
+    ''' <summary>
     ''' Whether a value in standard units is one the sizing formulas can take: pressure above
     ''' 0.4/0.7 bar (CylinderSizer.CalcolaDiametroMinimo), stroke time above 0.12 s (the peak flow
     ''' divides by Tempo - 0.12), stroke, tube length and speed not negative, angle within ±90°.
