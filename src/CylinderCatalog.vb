@@ -260,7 +260,7 @@ Public Class CylinderCatalog
         ' as Italian, where 12.5 concatenates as "12,5".
         stringadiragg = stringadiragg & ") and ((" & stringaarticoli & ".ID_ITEM=" & IndiciParametriC(1) & " AND csng(" & stringaarticoli & ".VALORE) =" & Replace(DiametroSelC, ",", ".") & ")"
         For i = 2 To NumeroIndiciParametriC
-            stringadiragg = stringadiragg & " or (" & stringaarticoli & ".ID_ITEM=" & ValveCatalog.IndiciParametri(i) & " AND csng(" & stringaarticoli & ".VALORE) =" & Replace(DiametroSelC, ",", ".") & ")"
+            stringadiragg = stringadiragg & " or (" & stringaarticoli & ".ID_ITEM=" & IndiciParametriC(i) & " AND csng(" & stringaarticoli & ".VALORE) =" & Replace(DiametroSelC, ",", ".") & ")"
         Next i
         stringadiragg = stringadiragg & ")"
         DaiIndiciParametri("Corsa")
@@ -867,7 +867,7 @@ Public Class CylinderCatalog
         DaiIndiciParametri("Diametro")
         stringadiragg = stringadiragg & ") and ((" & stringaarticoli & ".ID_ITEM=" & IndiciParametriC(1) & " AND csng(" & stringaarticoli & ".VALORE) =" & Replace(DiametroSelC, ",", ".") & ")"
         For i = 2 To NumeroIndiciParametriC
-            stringadiragg = stringadiragg & " or (" & stringaarticoli & ".ID_ITEM=" & ValveCatalog.IndiciParametri(i) & " AND csng(" & stringaarticoli & ".VALORE) =" & Replace(DiametroSelC, ",", ".") & ")"
+            stringadiragg = stringadiragg & " or (" & stringaarticoli & ".ID_ITEM=" & IndiciParametriC(i) & " AND csng(" & stringaarticoli & ".VALORE) =" & Replace(DiametroSelC, ",", ".") & ")"
         Next i
         stringadiragg = stringadiragg & ")"
         DaiIndiciParametri("Corsa")
