@@ -712,15 +712,16 @@ Public Class CylinderSizer
             ' The last inner diameter tried becomes the lower bound for the next selection. With
             ' SelezionaTubo each retry therefore moves to a strictly larger inner diameter.
             UltimoTuboSelezionatoEs = DinternoEs
-            ' The tube loop ends when no larger tube is found (inner diameter 0) or when
-            ' RisultatoPerTUbo becomes 1. RisultatoPerTUbo also becomes 1 in the branch where the
-            ' exhaust valve check fails afterwards.
+            ' The tube loop ends when no larger tube is found (inner diameter 0), when the inlet
+            ' valve cannot pass the flow, or when RisultatoPerTUbo becomes 1. RisultatoPerTUbo also
+            ' becomes 1 in the branch where the exhaust valve check fails afterwards.
             Do Until DinternoEs = 0 Or Not (RisultatoPerTUbo = 0)
                 If IdValvolaInUsoEs < 1000 Then
                     CalcolaPerditaPressioneValvolaDiIngresso(IdValvolaInUsoEs, PortataMassimaEs, Pressionedialimentazione, DeltaPvalvolainingressoEs, VerPressione)
                 Else
                     Eb80Selector.CalcolaPerditaPressioneValvolaDiIngressoeb80(IdValvolaInUsoEs, PortataMassimaEs, Pressionedialimentazione, DeltaPvalvolainingressoEs, VerPressione)
                 End If
+                If VerPressione Then Exit Do
                 ' Adding 1 turns the gauge supply pressure into absolute bar, the same base
                 ' CalcolaPerditaPressioneValvolaDiIngresso uses. Every later pressure in this
                 ' chain is on that base.
@@ -1463,7 +1464,12 @@ Riciclo:
             End If
             UltimoTuboSelezionatoNa = DinternoNa
             Do Until DinternoNa = 0 Or Not (RisultatoPerTubo = 0)
-                CalcolaPerditaPressioneValvolaDiIngresso(IdValvolaInUsoNa, PortataMassimaNa, Pressionedialimentazione, DeltaPvalvolainingressoNa, VerPressione)
+                If IdValvolaInUsoNa < 1000 Then
+                    CalcolaPerditaPressioneValvolaDiIngresso(IdValvolaInUsoNa, PortataMassimaNa, Pressionedialimentazione, DeltaPvalvolainingressoNa, VerPressione)
+                Else
+                    Eb80Selector.CalcolaPerditaPressioneValvolaDiIngressoeb80(IdValvolaInUsoNa, PortataMassimaNa, Pressionedialimentazione, DeltaPvalvolainingressoNa, VerPressione)
+                End If
+                If VerPressione Then Exit Do
                 PressioneIngressoTubiNa = Pressionedialimentazione + 1 - DeltaPvalvolainingressoNa
                 CalcolaPerditaPressioneTuboAlimentazione(PressioneIngressoTubiNa, Pressionedialimentazione, Lunghezzatubicollegamento, Numeroraccordicurvi, PortataMassimaNa, Desternona, DinternoNa, DeltaPtuboalimentazioneNa, CleTuboIngressoNa, LeTuboIngressoNa, VerPressione)
                 If Not VerPressione Then
@@ -1479,7 +1485,11 @@ Riciclo:
                             RisultatoPerTubo = 0
                         End If
                         If RisultatoPerTubo = 1 Then
-                            CalcolaPerditaPressioneValvolaInScarico(ValvolaScaricoRapidoForzata, PressioneIngressoValvolaPerScaricoNa, IdValvolaInUsoNa, PortataMassimaNa, Pressionedialimentazione, DeltaPValvolaInScaricoNa, VerPressione)
+                            If IdValvolaInUsoNa < 1000 Then
+                                CalcolaPerditaPressioneValvolaInScarico(ValvolaScaricoRapidoForzata, PressioneIngressoValvolaPerScaricoNa, IdValvolaInUsoNa, PortataMassimaNa, Pressionedialimentazione, DeltaPValvolaInScaricoNa, VerPressione)
+                            Else
+                                Eb80Selector.CalcolaPerditaPressioneValvolaInScaricoeb80(ValvolaScaricoRapidoForzata, PressioneIngressoValvolaPerScaricoNa, IdValvolaInUsoNa, PortataMassimaNa, Pressionedialimentazione, DeltaPValvolaInScaricoNa, VerPressione)
+                            End If
                             If Not VerPressione Then
                                 PressioneAlloScaricoNa = PressioneIngressoValvolaPerScaricoNa - DeltaPValvolaInScaricoNa
                                 If VerificaPressione(PressioneAlloScaricoNa, PressioneDisponibileNa) Then
@@ -1692,7 +1702,12 @@ Riciclo:
             End If
             UltimoTuboSelezionato = Dinterno
             Do Until Dinterno = 0 Or Not (RisultatoPerTubo = 0)
-                CalcolaPerditaPressioneValvolaDiIngresso(IdValvolaInUso, PortataMassima, Pressionedialimentazione, DeltaPvalvolainingresso, VerPressione)
+                If IdValvolaInUso < 1000 Then
+                    CalcolaPerditaPressioneValvolaDiIngresso(IdValvolaInUso, PortataMassima, Pressionedialimentazione, DeltaPvalvolainingresso, VerPressione)
+                Else
+                    Eb80Selector.CalcolaPerditaPressioneValvolaDiIngressoeb80(IdValvolaInUso, PortataMassima, Pressionedialimentazione, DeltaPvalvolainingresso, VerPressione)
+                End If
+                If VerPressione Then Exit Do
 
                 PressioneIngressoTubi = Pressionedialimentazione + 1 - DeltaPvalvolainingresso
                 CalcolaPerditaPressioneTuboAlimentazione(PressioneIngressoTubi, Pressionedialimentazione, Lunghezzatubicollegamento, Numeroraccordicurvi, PortataMassima, Desterno, Dinterno, DeltaPtuboalimentazione, CleTuboIngresso, LeTuboIngresso, VerPressione)
@@ -1720,7 +1735,11 @@ Riciclo:
                         End If
                         'calcolo con la valvola posizionata in fase di scarico
                         If RisultatoPerTubo = 1 Then
-                            CalcolaPerditaPressioneValvolaInScarico(ValvolaScaricoRapidoForzata, PressioneIngressoValvolaPerScarico, IdValvolaInUso, PortataMassima, Pressionedialimentazione, DeltaPValvolaInScarico, VerPressione)
+                            If IdValvolaInUso < 1000 Then
+                                CalcolaPerditaPressioneValvolaInScarico(ValvolaScaricoRapidoForzata, PressioneIngressoValvolaPerScarico, IdValvolaInUso, PortataMassima, Pressionedialimentazione, DeltaPValvolaInScarico, VerPressione)
+                            Else
+                                Eb80Selector.CalcolaPerditaPressioneValvolaInScaricoeb80(ValvolaScaricoRapidoForzata, PressioneIngressoValvolaPerScarico, IdValvolaInUso, PortataMassima, Pressionedialimentazione, DeltaPValvolaInScarico, VerPressione)
+                            End If
                             If Not VerPressione Then
                                 PressioneAlloScarico = PressioneIngressoValvolaPerScarico - DeltaPValvolaInScarico
                                 If VerificaPressione(PressioneAlloScarico, PressioneDisponibile) Then
@@ -2353,7 +2372,7 @@ Riciclo:
         Dim Alesaggio, ritardo As Single
         Dim Indice As Integer
         ritardo = 0
-        For Indice = 0 To TempiDiRitardo.GetUpperBound(0) - 1
+        For Indice = 0 To TempiDiRitardo.GetUpperBound(0)
             Alesaggio = TempiDiRitardo(Indice, 0)
             If DiametroCilindro = Alesaggio Then
                 ritardo = TempiDiRitardo(Indice, 1)
