@@ -169,6 +169,7 @@ Public Class PerOffline
         InIZIO = InStr(s, " ")
         If InIZIO <> 0 Then
             ss = Mid(s, 1, InIZIO - 1)
+            RifSommaCalcolata = ss
             s = Mid(s, InIZIO + 1)
         End If
         s = Replace(s, Chr(34), "")
