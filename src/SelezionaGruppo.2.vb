@@ -218,6 +218,7 @@ Partial Public Class SelezionaGruppo
 
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 ' Column 3 belongs to component 1: the code goes in row 1, the description in row
                 ' 2.
                 DataGridView1.Item(3, 1).Value = DataGridView2.Item(0, i).Value
@@ -265,9 +266,6 @@ Partial Public Class SelezionaGruppo
                     Else
                         Exit For
                     End If
-                    GruppiClasse2.DescComp2Scelto = "****"
-                    GruppiClasse2.Comp2Scelto = "****"
-                    DataGridView1.Item(4, 1).Value = "****"
 
                 Next
                 ' The outer loop reruns the variant search once per value of xx. The Exit For
@@ -302,9 +300,8 @@ Partial Public Class SelezionaGruppo
                             ' remainder and marks that slot as covered. With the example above,
                             ' "BBBCC" marks slot 2 and leaves "CC"; "CC" marks slot 3 and leaves
                             ' "". A slot whose code is "" removes nothing but is still marked. The
-                            ' remainder must be used up by slot 10, because a K above 10 matches
-                            ' no Case and Choice would stop shrinking.
-                            Do While Choice <> ""
+                            ' loop stops after slot 10, so any remainder beyond it is ignored.
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 2
@@ -368,6 +365,7 @@ Partial Public Class SelezionaGruppo
             ' Component 2 works like component 1 but uses column 4. The reset covers slots 3 and
             ' later, and marking starts at slot 3.
             If gruppiClasse1.ComposizioneGruppo(2) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp2Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -386,6 +384,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(4, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(4, 2).Value = GruppiClasse2.DescComp2Scelto
                 ' The same reset rule applies: only the unbroken run of "****" cells from column 5
@@ -445,7 +444,7 @@ Partial Public Class SelezionaGruppo
                             ' slot consumed and marked.
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(2)) + 1)
                             K = 2
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 3
@@ -459,33 +458,33 @@ Partial Public Class SelezionaGruppo
                                         Choice = Mid(Choice, Len(gruppiClasse1.ComposizioneGruppo(4)) + 1)
                                         DataGridView1.Item(6, 1).Value = "****"
                                     Case 5
-                                        GruppiClasse2.DescComp5Scelto = GruppiClasse2.DescComp2Scelto
-                                        GruppiClasse2.Comp5Scelto = GruppiClasse2.Comp2Scelto
+                                        GruppiClasse2.DescComp5Scelto = "****"
+                                        GruppiClasse2.Comp5Scelto = "****"
                                         DataGridView1.Item(7, 1).Value = "****"
                                         Choice = Mid(Choice, Len(gruppiClasse1.ComposizioneGruppo(5)) + 1)
                                     Case 6
-                                        GruppiClasse2.DescComp6Scelto = GruppiClasse2.DescComp2Scelto
-                                        GruppiClasse2.Comp6Scelto = GruppiClasse2.Comp2Scelto
+                                        GruppiClasse2.DescComp6Scelto = "****"
+                                        GruppiClasse2.Comp6Scelto = "****"
                                         DataGridView1.Item(8, 1).Value = "****"
                                         Choice = Mid(Choice, Len(gruppiClasse1.ComposizioneGruppo(6)) + 1)
                                     Case 7
-                                        GruppiClasse2.DescComp7Scelto = GruppiClasse2.DescComp2Scelto
-                                        GruppiClasse2.Comp7Scelto = GruppiClasse2.Comp2Scelto
+                                        GruppiClasse2.DescComp7Scelto = "****"
+                                        GruppiClasse2.Comp7Scelto = "****"
                                         DataGridView1.Item(9, 1).Value = "****"
                                         Choice = Mid(Choice, Len(gruppiClasse1.ComposizioneGruppo(7)) + 1)
                                     Case 8
-                                        GruppiClasse2.DescComp8Scelto = GruppiClasse2.DescComp2Scelto
-                                        GruppiClasse2.Comp8Scelto = GruppiClasse2.Comp2Scelto
+                                        GruppiClasse2.DescComp8Scelto = "****"
+                                        GruppiClasse2.Comp8Scelto = "****"
                                         DataGridView1.Item(10, 1).Value = "****"
                                         Choice = Mid(Choice, Len(gruppiClasse1.ComposizioneGruppo(8)) + 1)
                                     Case 9
-                                        GruppiClasse2.DescComp9Scelto = GruppiClasse2.DescComp2Scelto
-                                        GruppiClasse2.Comp9Scelto = GruppiClasse2.Comp2Scelto
+                                        GruppiClasse2.DescComp9Scelto = "****"
+                                        GruppiClasse2.Comp9Scelto = "****"
                                         DataGridView1.Item(11, 1).Value = "****"
                                         Choice = Mid(Choice, Len(gruppiClasse1.ComposizioneGruppo(9)) + 1)
                                     Case 10
-                                        GruppiClasse2.DescComp10Scelto = GruppiClasse2.DescComp2Scelto
-                                        GruppiClasse2.Comp10Scelto = GruppiClasse2.Comp2Scelto
+                                        GruppiClasse2.DescComp10Scelto = "****"
+                                        GruppiClasse2.Comp10Scelto = "****"
                                         DataGridView1.Item(12, 1).Value = "****"
                                         Choice = Mid(Choice, Len(gruppiClasse1.ComposizioneGruppo(10)) + 1)
                                 End Select
@@ -501,6 +500,7 @@ Partial Public Class SelezionaGruppo
             ' Component 3 uses column 5. The reset covers slots 4..RighePres, and marking starts
             ' at slot 4.
             If gruppiClasse1.ComposizioneGruppo(3) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp3Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -519,6 +519,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(5, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(5, 2).Value = GruppiClasse2.DescComp3Scelto
                 For k1 = 4 To RighePres
@@ -570,7 +571,7 @@ Partial Public Class SelezionaGruppo
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(3)) + 1)
 
                             K = 3
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 4
@@ -621,6 +622,7 @@ Partial Public Class SelezionaGruppo
             ' Component 4 uses column 6. The reset and the marking both start at slot 5, and
             ' Choice joins slots 4 through 10.
             If gruppiClasse1.ComposizioneGruppo(4) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp4Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -639,6 +641,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(6, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(6, 2).Value = GruppiClasse2.DescComp4Scelto
                 For k1 = 5 To RighePres
@@ -681,7 +684,7 @@ Partial Public Class SelezionaGruppo
 
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(4)) + 1)
                             K = 4
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 5
@@ -728,6 +731,7 @@ Partial Public Class SelezionaGruppo
             ' Component 5 uses column 7. The reset and the marking both start at slot 6, and
             ' Choice joins slots 5 through 10.
             If gruppiClasse1.ComposizioneGruppo(5) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp5Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -746,6 +750,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(7, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(7, 2).Value = GruppiClasse2.DescComp5Scelto
                 For k1 = 6 To RighePres
@@ -785,7 +790,7 @@ Partial Public Class SelezionaGruppo
 
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(5)) + 1)
                             K = 5
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 6
@@ -826,6 +831,7 @@ Partial Public Class SelezionaGruppo
             ' Component 6 uses column 8. The reset and the marking both start at slot 7, and
             ' Choice joins slots 6 through 10.
             If gruppiClasse1.ComposizioneGruppo(6) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp6Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -844,6 +850,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(8, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(8, 2).Value = GruppiClasse2.DescComp6Scelto
                 For k1 = 7 To RighePres
@@ -879,7 +886,7 @@ Partial Public Class SelezionaGruppo
 
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(6)) + 1)
                             K = 6
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 7
@@ -915,6 +922,7 @@ Partial Public Class SelezionaGruppo
             ' Component 7 uses column 9. The reset and the marking both start at slot 8, and
             ' Choice joins slots 7 through 10.
             If gruppiClasse1.ComposizioneGruppo(7) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp7Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -933,6 +941,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(9, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(9, 2).Value = GruppiClasse2.DescComp7Scelto
                 For k1 = 8 To RighePres
@@ -966,7 +975,7 @@ Partial Public Class SelezionaGruppo
 
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(7)) + 1)
                             K = 7
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 8
@@ -994,6 +1003,7 @@ Partial Public Class SelezionaGruppo
             End If
             ' Component 8 uses column 10. Only slots 9 and 10 can be reset or marked.
             If gruppiClasse1.ComposizioneGruppo(8) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp8Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -1012,6 +1022,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(10, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(10, 2).Value = GruppiClasse2.DescComp8Scelto
                 For k1 = 9 To RighePres
@@ -1043,7 +1054,7 @@ Partial Public Class SelezionaGruppo
                         If InStr(1, VarInd(i), Choice, CompareMethod.Binary) = 1 And InStr(sel1, CodInd(i), CompareMethod.Binary) = 1 Then
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(8)) + 1)
                             K = 8
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 9
@@ -1067,6 +1078,7 @@ Partial Public Class SelezionaGruppo
             End If
             ' Component 9 uses column 11. Only slot 10 can be reset or marked.
             If gruppiClasse1.ComposizioneGruppo(9) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp9Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -1085,6 +1097,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(11, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(11, 2).Value = GruppiClasse2.DescComp9Scelto
 
@@ -1113,11 +1126,11 @@ Partial Public Class SelezionaGruppo
 
                     For i = 1 To 10
                         If InStr(1, VarInd(i), Choice, CompareMethod.Binary) = 1 And InStr(sel1, CodInd(i), CompareMethod.Binary) = 1 Then
-                            ' The remainder after slot 9's code must equal slot 10's code length
-                            ' exactly; anything longer matches no Case.
+                            ' The remainder after slot 9's code marks slot 10; anything beyond
+                            ' slot 10's code length is ignored.
                             Choice = Mid(VarInd(i), Len(gruppiClasse1.ComposizioneGruppo(9)) + 1)
                             K = 9
-                            Do While Choice <> ""
+                            Do While Choice <> "" And K < 10
                                 K = K + 1
                                 Select Case K
                                     Case 10
@@ -1135,6 +1148,7 @@ Partial Public Class SelezionaGruppo
             ' Slot 10 is the last one and has no later slots, so choosing it only stores the code
             ' and description in column 12, with no reset and no marking.
             If gruppiClasse1.ComposizioneGruppo(10) = PerOffline.GruppoInSelezione Then
+                i = Int(e.RowIndex)
                 GruppiClasse2.Comp10Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -1153,6 +1167,7 @@ Partial Public Class SelezionaGruppo
                     End If
                 Loop
                 rsT1.Close()
+                sqlConn.Close()
                 DataGridView1.Item(12, 1).Value = DataGridView2.Item(0, i).Value
                 DataGridView1.Item(12, 2).Value = GruppiClasse2.DescComp10Scelto
             End If
