@@ -40,9 +40,9 @@ Partial Public Class SelezionaGruppo
         riga = Int(e.RowIndex)
 
         ' A "****" in row 1 of the clicked column blocks the click, whether it lands on row 0 or
-        ' row 1. And does not short-circuit, so both cell lookups always run, and the clicked cell
-        ' and row 1 must both hold a value in this column.
-        If (riga = 1 And DataGridView1.Item(colo, riga).Value.ToString = "****") Or (riga = 0 And DataGridView1.Item(colo, 1).Value.ToString = "****") Then
+        ' row 1. AndAlso short-circuits, so a cell is read only when the click is on row 0 or
+        ' row 1, and row 1 must then hold a value in this column.
+        If (riga = 1 AndAlso DataGridView1.Item(colo, riga).Value.ToString = "****") OrElse (riga = 0 AndAlso DataGridView1.Item(colo, 1).Value.ToString = "****") Then
             Exit Sub
         End If
 
