@@ -257,7 +257,7 @@ Public Class ValveCatalog
         Indice = 0
         ' Returns the first index paired with Parametro, e.g. "Portata" gives 55, or 0 if the name
         ' is absent.
-        For i = 0 To ParametriPerIsoleConfigurabili.GetUpperBound(0)
+        For i = 0 To Math.Min(ParametriPerIsoleConfigurabili.GetUpperBound(0), IndParametriPerIsoleConfigurabili.GetUpperBound(0))
             If ParametriPerIsoleConfigurabili(i) = Parametro Then
                 Indice = IndParametriPerIsoleConfigurabili(i)
                 Exit For
@@ -338,6 +338,7 @@ Public Class ValveCatalog
         DbcCalreVan = New OleDb.OleDbConnection(STRCon)
 
         DbcCalreVan.Open()
+        Try
 
         ' At least one valve family must have been found, because element 1 is read
         ' unconditionally and opens the WHERE clause.
@@ -494,7 +495,7 @@ Public Class ValveCatalog
                         While Rs3.Read
                             ' Each distinct id_serie is appended to a "-" separated string, e.g.
                             ' "12-15", while Id_serieValvole keeps only the last one read.
-                            If InStr(Id_serieValvoles(NumeroValvole), Rs3.Item("id_serie")) = 0 Then
+                            If InStr("-" & Id_serieValvoles(NumeroValvole) & "-", "-" & Rs3.Item("id_serie") & "-") = 0 Then
 
                                 Id_serieValvole(NumeroValvole) = Rs3.Item("id_serie")
 
@@ -513,7 +514,9 @@ Public Class ValveCatalog
         End While
         Rs1.Close()
 
-        DbcCalreVan.Close()
+        Finally
+            DbcCalreVan.Close()
+        End Try
     End Sub
 
     '*************************************************
