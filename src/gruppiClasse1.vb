@@ -108,6 +108,7 @@ Public Class gruppiClasse1
         Dim ConnAccess As String = Connessioni.DaiConnessioneEasySizer
         Dim cnAccess As OleDbConnection = New OleDbConnection(ConnAccess)
         cnAccess.Open()
+        Try
 
         StringaPressioneMonte = CStr(99)
         StringaPressioneMonteAlta = CStr(99)
@@ -209,7 +210,7 @@ Public Class gruppiClasse1
             ' Every row whose pregolata equals the rounded pressure overwrites the pair, so the
             ' last match counts. With no match both values stay 0, the average is 0, and any
             ' positive flow fails the check.
-            If rdr("pregolata") = PressioneUtile05alta Then
+            If rdr("pregolata") = PressioneUtile05alta AndAlso StringaPressioneMonte <> "99" AndAlso StringaPressioneMonteAlta <> "99" Then
                 PressioneutileBassa = rdr(StringaPressioneMonte)
                 PressioneutileAlta = rdr(StringaPressioneMonteAlta)
             End If
@@ -219,7 +220,9 @@ Public Class gruppiClasse1
         PressioneutileBassa = PressioneutileBassa + (PressioneutileAlta - PressioneutileBassa) / 2
         rdr.Close()
 
-        cnAccess.Close()
+        Finally
+            cnAccess.Close()
+        End Try
         ' The check passes when the averaged table flow, at this inlet and regulated pressure, is
         ' at least the required flow.
         If PressioneutileBassa < PortataPerConfronto Then VerificaRegolatorioOR = False
@@ -248,6 +251,7 @@ Public Class gruppiClasse1
         Dim ConnAccess As String = Connessioni.DaiConnessioneEasySizer
         Dim cnAccess As OleDbConnection = New OleDbConnection(ConnAccess)
         cnAccess.Open()
+        Try
 
         StringaPressioneMonte = CStr(99)
         StringaPressioneMonteAlta = CStr(99)
@@ -343,7 +347,7 @@ Public Class gruppiClasse1
 
         'Tento il primo tentativo lavorando con gli interi
         While rdr.Read()
-            If rdr("pregolata") = PressioneUtile1alta Then
+            If rdr("pregolata") = PressioneUtile1alta AndAlso StringaPressioneMonte <> "99" AndAlso StringaPressioneMonteAlta <> "99" Then
                 PressioneutileBassa = rdr(StringaPressioneMonte)
                 PressioneutileAlta = rdr(StringaPressioneMonteAlta)
             End If
@@ -353,7 +357,9 @@ Public Class gruppiClasse1
         'Interpolo
         PressioneutileBassa = PressioneutileBassa + (PressioneutileAlta - PressioneutileBassa) / 2
         rdr.Close()
-        cnAccess.Close()
+        Finally
+            cnAccess.Close()
+        End Try
         If PressioneutileBassa < PortataPerConfronto Then VerificaRegolatorioOR = False
 
         Return VerificaRegolatorioOR
@@ -381,6 +387,7 @@ Public Class gruppiClasse1
         Dim ConnessioneEasy As String = Connessioni.DaiConnessioneEasySizer
         Dim cnnEasy As OleDbConnection = New OleDbConnection(ConnessioneEasy)
         cnnEasy.Open()
+        Try
 
 
         Flag2 = False
@@ -420,7 +427,9 @@ Public Class gruppiClasse1
         End While
 
         rdrRisultati.Close()
-        cnnEasy.Close()
+        Finally
+            cnnEasy.Close()
+        End Try
 
 
     End Sub
@@ -448,6 +457,7 @@ Public Class gruppiClasse1
         Dim ConnessioneEasy As String = Connessioni.DaiConnessioneEasySizer
         Dim cnnEasy As OleDbConnection = New OleDbConnection(ConnessioneEasy)
         cnnEasy.Open()
+        Try
 
         'Estraggo dei gruppi con un unico risultato
         SelectUnicoGruppo = "select gruppo from gruppi group by gruppo order by gruppo"
@@ -555,7 +565,9 @@ Public Class gruppiClasse1
         End While
         rdrUnicoGruppo.Close()
 
-        cnnEasy.Close()
+        Finally
+            cnnEasy.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -586,6 +598,7 @@ Public Class gruppiClasse1
         Dim ConnessioneEasy As String = Connessioni.DaiConnessioneEasySizer
         Dim cnnEasy As OleDbConnection = New OleDbConnection(ConnessioneEasy)
         cnnEasy.Open()
+        Try
 
         'Estraggo dei gruppi con un unico risultato
         SelectUnicoGruppo = "select gruppo from gruppi group by gruppo order by gruppo"
@@ -711,7 +724,9 @@ Public Class gruppiClasse1
 
         rdrUnicoGruppo.Close()
 
-        cnnEasy.Close()
+        Finally
+            cnnEasy.Close()
+        End Try
 
 
     End Sub
@@ -761,6 +776,7 @@ Public Class gruppiClasse1
         Dim ConnessioneEasy As String = Connessioni.DaiConnessioneEasySizer
         Dim cnnEasy As OleDbConnection = New OleDbConnection(ConnessioneEasy)
         cnnEasy.Open()
+        Try
 
 
         'Riempe set di dati con sceta di tubo partendo dal piu piccolo
@@ -782,7 +798,9 @@ Public Class gruppiClasse1
         End While
 
         rdrRisultati.Close()
-        cnnEasy.Close()
+        Finally
+            cnnEasy.Close()
+        End Try
 
         ' Each fitting adds 200 length units to the straight length. For example, 5 + 200 * 2 =
         ' 405, and 405/1000 = 0.405. Then 0.405^0.65 ≈ 0.556, so smax ≈ 1.8 * c1.
@@ -833,6 +851,7 @@ Public Class gruppiClasse1
         Dim ConnessioneEasy As String = Connessioni.DaiConnessioneEasySizer
         Dim cnnEasy As OleDbConnection = New OleDbConnection(ConnessioneEasy)
         cnnEasy.Open()
+        Try
 
 
         'Riempe set di dati con sceta di tubo partendo dal piu piccolo
@@ -852,7 +871,9 @@ Public Class gruppiClasse1
         End While
 
         rdrRisultati.Close()
-        cnnEasy.Close()
+        Finally
+            cnnEasy.Close()
+        End Try
 
         LunghezzaTuboVirtuale = LunghezzaTubo + 200 * NumeroRaccordi 'm
         smax = c1 * 1 / ((LunghezzaTuboVirtuale / 1000) ^ (0.65)) 'Nm3/min
@@ -991,6 +1012,7 @@ Public Class gruppiClasse1
         Dim ConnessioneEasy As String = Connessioni.DaiConnessioneEasySizer
         Dim cnnEasy As OleDbConnection = New OleDbConnection(ConnessioneEasy)
         cnnEasy.Open()
+        Try
 
         Dim sqlRisultati As String = "SELECT * from gruppi where gruppo=? and famiglia=? and componente=?"
         Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
@@ -1010,7 +1032,9 @@ Public Class gruppiClasse1
         End While
 
         rdrRisultati.Close()
-        cnnEasy.Close()
+        Finally
+            cnnEasy.Close()
+        End Try
 
         ' Without a row the flag stays True, yet this formula still runs on zero coefficients.
         ' Callers have to check the flag before using the output.
@@ -1044,6 +1068,7 @@ Public Class gruppiClasse1
         Dim ConnessioneEasy As String = Connessioni.DaiConnessioneEasySizer
         Dim cnnEasy As OleDbConnection = New OleDbConnection(ConnessioneEasy)
         cnnEasy.Open()
+        Try
 
         Dim sqlRisultati As String = "SELECT * from gruppi where gruppo=? and famiglia=? and componente=?"
         Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
@@ -1061,7 +1086,9 @@ Public Class gruppiClasse1
         End While
 
         rdrRisultati.Close()
-        cnnEasy.Close()
+        Finally
+            cnnEasy.Close()
+        End Try
 
         ' When no row was found, the loss stays 0 and the error flag stays set.
         If ErroreNelCalcolo = True Then Exit Sub
