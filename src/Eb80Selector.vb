@@ -944,7 +944,7 @@ Public Class Eb80Selector
                                     ' Example: "3" then "7" gives "3-7". Id_serieValvole keeps the
                                     ' last id added. The test is a substring search, so an id
                                     ' already contained in the string counts as present.
-                                    If InStr(Id_serieValvoles(NumeroValvole), rec2("id_serie")) = 0 Then
+                                    If InStr("-" & Id_serieValvoles(NumeroValvole) & "-", "-" & rec2("id_serie") & "-") = 0 Then
                                         Id_serieValvole(NumeroValvole) = rec2("id_serie")
                                         If Id_serieValvoles(NumeroValvole) = "" Then
                                             Id_serieValvoles(NumeroValvole) = rec2("id_serie")
@@ -1334,7 +1334,7 @@ Public Class Eb80Selector
                                                     Cmd2 = New OleDb.OleDbCommand(strSql0, cn)
                                                     rec2 = Cmd2.ExecuteReader
                                                     Do While rec2.Read
-                                                        If InStr(Id_serieValvoles(NumeroValvole), rec2("id_serie")) = 0 Then
+                                                        If InStr("-" & Id_serieValvoles(NumeroValvole) & "-", "-" & rec2("id_serie") & "-") = 0 Then
                                                             Id_serieValvole(NumeroValvole) = rec2("id_serie")
                                                             If Id_serieValvoles(NumeroValvole) = "" Then
                                                                 Id_serieValvoles(NumeroValvole) = rec2("id_serie")
@@ -1679,7 +1679,7 @@ Public Class Eb80Selector
                                     ' Example: "3" then "7" gives "3-7". Id_serieValvole keeps the
                                     ' last id added. The test is a substring search, so an id
                                     ' already contained in the string counts as present.
-                                    If InStr(Id_serieValvoles(NumeroValvole), rec2("id_serie")) = 0 Then
+                                    If InStr("-" & Id_serieValvoles(NumeroValvole) & "-", "-" & rec2("id_serie") & "-") = 0 Then
                                         Id_serieValvole(NumeroValvole) = rec2("id_serie")
                                         If Id_serieValvoles(NumeroValvole) = "" Then
                                             Id_serieValvoles(NumeroValvole) = rec2("id_serie")
@@ -2134,7 +2134,7 @@ Public Class Eb80Selector
                                                                 ' Id_serieValvole keeps the last id added. The test
                                                                 ' is a substring search, so an id already contained
                                                                 ' in the string counts as present.
-                                                                If InStr(Id_serieValvoles(NumeroValvole), rec2("id_serie")) = 0 Then
+                                                                If InStr("-" & Id_serieValvoles(NumeroValvole) & "-", "-" & rec2("id_serie") & "-") = 0 Then
                                                                     Id_serieValvole(NumeroValvole) = rec2("id_serie")
                                                                     If Id_serieValvoles(NumeroValvole) = "" Then
                                                                         Id_serieValvoles(NumeroValvole) = rec2("id_serie")
