@@ -41,6 +41,16 @@ Public Class DefinizioneDatiTests
         Assert.True(Forma.Button2.Visible)
         Assert.True(Forma.Button3.Visible)
         Assert.False(Forma.DataGridView2.Visible)
+
+        ' 100 N and 10 kg over 200 mm in 1 s: without cushioning the EB 80 5/3 valve (350 Nl/min,
+        ' ids from 1000 up in their own table) is the smallest that passes.
+        Forma.TextBox1.Text = "100"
+        Forma.TextBox2.Text = "200"
+        Forma.TextBox5.Text = "10"
+        Forma.TextBox10.Text = "1"
+        Forma.Button8.PerformClick()
+        Assert.Equal(DaiLingua(Testo0062, "Portata nominale"), Forma.DataGridView2.Rows(9).Cells(0).Value)
+        Assert.Equal("350", Forma.DataGridView2.Rows(9).Cells(1).Value)
         Forma.Close()
     End Sub
 
