@@ -59,6 +59,12 @@ Public Class GruppiTests
         Assert.Equal(1, gruppiClasse1.NumeroRisultati)
         Assert.Equal("Modulare 1 1/4", Cella(1, 0))
         Assert.EndsWith(" 6 mm", Cella(2, 0))
+
+        ' Below 2 bar at the regulator's inlet the tables have no column: no group, and no error.
+        Richiesta("1.8", "1", "100")
+        Forma.Button12.PerformClick()
+        Assert.Equal(0, gruppiClasse1.NumeroRisultati)
+        Assert.Equal(DaiLingua(Testo0220, "Nessuna"), Cella(0, 0))
         Forma.Close()
     End Sub
 
