@@ -5,18 +5,18 @@
 ''' </summary>
 Public Class SelezionaGruppoTests
 
-    Private Shared Function Apri() As SelezionaGruppo
+    Private Shared Function Apri(Optional Secondo As String = "LUB") As SelezionaGruppo
         Ambiente.Prepara()
         Traduci.LinguaInUso = "It"
         For i As Integer = 1 To 10
             gruppiClasse1.ComposizioneGruppo(i) = ""
         Next
         gruppiClasse1.ComposizioneGruppo(1) = "FIL"
-        gruppiClasse1.ComposizioneGruppo(2) = "LUB"
+        gruppiClasse1.ComposizioneGruppo(2) = Secondo
         Dim Form As New SelezionaGruppo
         Form.DataGridView1.ColumnCount = 5
-        Form.DataGridView1.Rows.Add("Gruppo", "Famiglia", "Tubo", "Seleziona FIL", "Seleziona LUB")
-        Form.DataGridView1.Rows.Add("Modulare", "Modulare 1 1/4", "8", "FIL", "LUB")
+        Form.DataGridView1.Rows.Add("Gruppo", "Famiglia", "Tubo", "Seleziona FIL", "Seleziona " & Secondo)
+        Form.DataGridView1.Rows.Add("Modulare", "Modulare 1 1/4", "8", "FIL", Secondo)
         Form.FormCheMiHaAperto = New DataGridView With {.ColumnCount = 3}
         Form.Show()
         Clic(Form.DataGridView1, 0, 1)
@@ -58,6 +58,17 @@ Public Class SelezionaGruppoTests
         Assert.Single(Application.OpenForms.OfType(Of SelArticoliVirtuale)())
         Assert.Equal(520, PerSelezioneCilindro.FamigliaInEsame)
         Chiudi(Of SelArticoliVirtuale)()
+        Form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UnComponenteInDueSlotPrendeLArticoloInEntrambi()
+        Dim Form As SelezionaGruppo = Apri("FIL")
+        Clic(Form.DataGridView1, 3, 1)
+        Chiudi(Of SelArticoliVirtuale)()
+        Clic(Form.DataGridView2, 0, 2)
+        Assert.Equal("MF1-14", Form.DataGridView1.Item(3, 1).Value)
+        Assert.Equal("MF1-14", Form.DataGridView1.Item(4, 1).Value)
         Form.Close()
     End Sub
 
