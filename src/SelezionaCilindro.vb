@@ -526,9 +526,9 @@ Public Class SelezionaCilindro
 
     Private Sub DataGridView1_CellContentClick_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
         Dim colindex As Integer
-        colindex = Int(e.ColumnIndex)
+        colindex = e.ColumnIndex
         Dim rowindex As Integer
-        rowindex = Int(e.RowIndex)
+        rowindex = e.RowIndex
         If colindex = 2 Then
             ' Column 2 is the image column added after the code and description columns, so a
             ' click there prints the data sheet for that row's code.
@@ -659,9 +659,9 @@ Public Class SelezionaCilindro
 
     Private Sub DataGridView2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellContentClick
         Dim colindex As Integer
-        colindex = Int(e.ColumnIndex)
+        colindex = e.ColumnIndex
         Dim rowindex As Integer
-        rowindex = Int(e.RowIndex)
+        rowindex = e.RowIndex
         ' DataGridView2 has one text column, so the configurator image column is index 1.
         If colindex = 1 Then
             Dim ida As Long

@@ -143,8 +143,8 @@ Partial Public Class SelezionaGruppo
 
         ' RowIndex or ColumnIndex is -1 when a header is clicked. The i > 1 tests below therefore
         ' also exclude header clicks.
-        x = Int(e.ColumnIndex)
-        i = Int(e.RowIndex)
+        x = e.ColumnIndex
+        i = e.RowIndex
         ' Rows 0 and 1 never trigger either action. Column 2 only stores the code in
         ' ValveCatalog.CodiceSelezionato and prints its sheet; no group slot is touched.
         If i > 1 And x = 2 Then
@@ -365,7 +365,7 @@ Partial Public Class SelezionaGruppo
             ' Component 2 works like component 1 but uses column 4. The reset covers slots 3 and
             ' later, and marking starts at slot 3.
             If gruppiClasse1.ComposizioneGruppo(2) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp2Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -500,7 +500,7 @@ Partial Public Class SelezionaGruppo
             ' Component 3 uses column 5. The reset covers slots 4..RighePres, and marking starts
             ' at slot 4.
             If gruppiClasse1.ComposizioneGruppo(3) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp3Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -622,7 +622,7 @@ Partial Public Class SelezionaGruppo
             ' Component 4 uses column 6. The reset and the marking both start at slot 5, and
             ' Choice joins slots 4 through 10.
             If gruppiClasse1.ComposizioneGruppo(4) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp4Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -731,7 +731,7 @@ Partial Public Class SelezionaGruppo
             ' Component 5 uses column 7. The reset and the marking both start at slot 6, and
             ' Choice joins slots 5 through 10.
             If gruppiClasse1.ComposizioneGruppo(5) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp5Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -831,7 +831,7 @@ Partial Public Class SelezionaGruppo
             ' Component 6 uses column 8. The reset and the marking both start at slot 7, and
             ' Choice joins slots 6 through 10.
             If gruppiClasse1.ComposizioneGruppo(6) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp6Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -922,7 +922,7 @@ Partial Public Class SelezionaGruppo
             ' Component 7 uses column 9. The reset and the marking both start at slot 8, and
             ' Choice joins slots 7 through 10.
             If gruppiClasse1.ComposizioneGruppo(7) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp7Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -1003,7 +1003,7 @@ Partial Public Class SelezionaGruppo
             End If
             ' Component 8 uses column 10. Only slots 9 and 10 can be reset or marked.
             If gruppiClasse1.ComposizioneGruppo(8) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp8Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -1078,7 +1078,7 @@ Partial Public Class SelezionaGruppo
             End If
             ' Component 9 uses column 11. Only slot 10 can be reset or marked.
             If gruppiClasse1.ComposizioneGruppo(9) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp9Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)
@@ -1148,7 +1148,7 @@ Partial Public Class SelezionaGruppo
             ' Slot 10 is the last one and has no later slots, so choosing it only stores the code
             ' and description in column 12, with no reset and no marking.
             If gruppiClasse1.ComposizioneGruppo(10) = PerOffline.GruppoInSelezione Then
-                i = Int(e.RowIndex)
+                i = e.RowIndex
                 GruppiClasse2.Comp10Scelto = DataGridView2.Item(0, i).Value
                 Sqlc = Connessioni.DaiConnessioneMetalWork()
                 sqlConn = New Data.OleDb.OleDbConnection(Sqlc)

@@ -14,8 +14,8 @@ Partial Public Class SelezionaGruppo
         Dim coldv1 As Integer
         Dim riggv1 As Integer
 
-        coldv1 = Int(e.ColumnIndex)
-        riggv1 = Int(e.RowIndex)
+        coldv1 = e.ColumnIndex
+        riggv1 = e.RowIndex
 
         ' Headers report index -1; they, row 0 and column 0 are skipped, so the cursor keeps its
         ' last setting there.
@@ -47,8 +47,8 @@ Partial Public Class SelezionaGruppo
     Private Sub DataGridView2_CellMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView2.CellMouseMove
 
 
-        Dim coldgv2 As Integer = Int(e.ColumnIndex)
-        Dim riggdgv2 As Integer = Int(e.RowIndex)
+        Dim coldgv2 As Integer = e.ColumnIndex
+        Dim riggdgv2 As Integer = e.RowIndex
 
 
         ' Headers (-1) and row 0 are excluded; only columns 0 and 2 below them get the hand.

@@ -36,8 +36,8 @@ Partial Public Class SelezionaGruppo
         Dim ColId As Long
 
 
-        colo = Int(e.ColumnIndex)
-        riga = Int(e.RowIndex)
+        colo = e.ColumnIndex
+        riga = e.RowIndex
 
         ' A "****" in row 1 of the clicked column blocks the click, whether it lands on row 0 or
         ' row 1. AndAlso short-circuits, so a cell is read only when the click is on row 0 or

@@ -572,8 +572,8 @@ Public Class SelezionaValvola
         Dim colonna As Integer
         Dim riga As Integer
         Dim appDiComodo As String
-        colonna = Int(e.ColumnIndex)
-        riga = Int(e.RowIndex)
+        colonna = e.ColumnIndex
+        riga = e.RowIndex
         ' Row 0 holds the header texts, so riga > 0 skips it and riga n maps to
         ' DescrizioneValvolav(n). This holds only while the grid was filled by Button1_Click from
         ' the arrays still in memory.
