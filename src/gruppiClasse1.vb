@@ -110,8 +110,8 @@ Public Class gruppiClasse1
         cnAccess.Open()
         Try
 
-        StringaPressioneMonte = CStr(99)
-        StringaPressioneMonteAlta = CStr(99)
+        StringaPressioneMonte = "99"
+        StringaPressioneMonteAlta = "99"
 
         ' Only gauge pressures from 2 to 20 name a column. Any other value leaves the name as
         ' "99".
@@ -253,8 +253,8 @@ Public Class gruppiClasse1
         cnAccess.Open()
         Try
 
-        StringaPressioneMonte = CStr(99)
-        StringaPressioneMonteAlta = CStr(99)
+        StringaPressioneMonte = "99"
+        StringaPressioneMonteAlta = "99"
 
         Select Case PressioneManometricaMonte
             Case 2
