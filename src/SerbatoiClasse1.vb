@@ -75,11 +75,11 @@ Public Class SerbatoiClasse1
         PressioneIniziale = PressioneInizialeInput + 1
         PressioneFinaleAccettabile = PressioneFinaleAccettabileInput + 1
 
-        Dim RaggioCilindro As Single = AlesaggioCIlindro / 10
-        Dim CorsaCilindra As Single = CorsaCilindro / 10
+        Dim DiametroCilindroCm As Single = AlesaggioCIlindro / 10
+        Dim CorsaCilindroCm As Single = CorsaCilindro / 10
         ' Example with the test values: pi * 20 * 6.3 * 6.3 / 4 = 623.4, times 4 / (7 - 4) =
         ' 831.2, which gives 0.8312 in VolumeLitri.
-        Dim VolumeD As Single = CylinderSizer.Pigreco * CorsaCilindra * RaggioCilindro * RaggioCilindro / 4
+        Dim VolumeD As Single = CylinderSizer.Pigreco * CorsaCilindroCm * DiametroCilindroCm * DiametroCilindroCm / 4
         VolumeD = VolumeD * (PressioneFinaleAccettabile / (PressioneIniziale - PressioneFinaleAccettabile))
         Dim VolumeLitri As Single = VolumeD / 1000
 
