@@ -32,7 +32,6 @@ Partial Public Class SelezionaGruppo
 
         Dim myreader1 As OleDb.OleDbDataReader
         Dim TestoLavoro As String
-        Dim gugu As String = ""
         Dim ColId As Long
 
 
