@@ -340,179 +340,179 @@ Public Class ValveCatalog
         DbcCalreVan.Open()
         Try
 
-        ' At least one valve family must have been found, because element 1 is read
-        ' unconditionally and opens the WHERE clause.
-        IndFam = IndFamiglieValvole(1)
-        NomeFileB00 = "B00" & Mid(Traduci.LinguaInUso, 1, 1)
-        NomeFileBH1 = "BH1" & Mid(Traduci.LinguaInUso, 1, 1)
+            ' At least one valve family must have been found, because element 1 is read
+            ' unconditionally and opens the WHERE clause.
+            IndFam = IndFamiglieValvole(1)
+            NomeFileB00 = "B00" & Mid(Traduci.LinguaInUso, 1, 1)
+            NomeFileBH1 = "BH1" & Mid(Traduci.LinguaInUso, 1, 1)
 
-        ' The language-specific attribute table is joined six times, once per alias. Every article
-        ' comes back once per combination of its matching attribute rows, which is why results are
-        ' de-duplicated by id_art below.
-        Strsql = "SELECT BD1.ID_FAM, BD1.ID_ART," & NomeFileBH1 & ".ID_ITEM," & NomeFileBH1 & ".VALORE, BH1_1.ID_ITEM, BH1_1.VALORE, BH1_2.ID_ITEM, BH1_2.VALORE, BH1_3.ID_ITEM, BH1_3.VALORE, BH1_4.ID_ITEM, BH1_4.VALORE, BH1_5.ID_ITEM, BH1_5.VALORE "
-        Strsql = Strsql & " FROM (((((BD1 INNER JOIN " & NomeFileBH1 & " ON BD1.ID_ART = " & NomeFileBH1 & ".ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_1 ON BD1.ID_ART = BH1_1.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_2 ON BD1.ID_ART = BH1_2.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_3 ON BD1.ID_ART = BH1_3.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_4 ON BD1.ID_ART = BH1_4.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_5 ON BD1.ID_ART = BH1_5.ID_ART "
-        Strsql = Strsql & " WHERE ( BD1.id_fam =" & IndFam
-        For INT1 = 2 To IndFamiglieValvole.GetUpperBound(0)
-            IndFam = IndFamiglieValvole(INT1)
-            Strsql = Strsql & " or  bd1.id_fam= " & IndFam
-        Next
-        DaiIndiciParametri("Portata")
-
-        ' PortataSel is turned into text with the current culture, so a decimal comma is swapped
-        ' for a point to give a valid SQL literal, e.g. 2,5 becomes 2.5. AND binds tighter than
-        ' OR, so each item/value pair is tested together.
-        Strsql = Strsql & ") and (" & NomeFileBH1 & ".ID_ITEM=" & IndiciParametri(1) & " AND csng(" & NomeFileBH1 & ".VALORE) >=" & Replace(PortataSel, ",", ".")
-        For INT1 = 2 To NumeroIndiciParametri
-            Strsql = Strsql & " or " & NomeFileBH1 & ".ID_ITEM=" & IndiciParametri(INT1) & " AND csng(" & NomeFileBH1 & ".VALORE) >=" & Replace(PortataSel, ",", ".")
-        Next
-        Strsql = Strsql & ")"
-
-        DaiIndiciParametri("Pressione")
-        Strsql = Strsql & "AND ((BH1_1.ID_ITEM=" & IndiciParametri(1) & " AND csng(BH1_1.VALORE) >=" & Replace(PressioneSel, ",", ".") & ")"
-        For INT1 = 2 To NumeroIndiciParametri
-            Strsql = Strsql & " or ( BH1_1.ID_ITEM=" & IndiciParametri(INT1) & " AND csng(BH1_1.VALORE) >=" & Replace(PressioneSel, ",", ".") & ")"
-        Next
-        ' Items 141 and 182 pass with any value. Their range text can't be compared in SQL, so the
-        ' upper bound is checked after reading.
-        Strsql = Strsql & " or ( BH1_1.ID_ITEM=141  )"
-        Strsql = Strsql & " or ( BH1_1.ID_ITEM=182 )"
-        Strsql = Strsql & ")"
-        Strsql = Strsql & " order by bd1.id_art"
-
-        Cmd1 = New OleDb.OleDbCommand(Strsql, DbcCalreVan)
-        Rs1 = Cmd1.ExecuteReader
-        While Rs1.Read
-            StringaAppoggio1 = ""
-            PressioneSup = 0
-            Trovato = False
-
-            'Se è già presente Id_art in lista
-            For i = 1 To NumeroValvole
-                If IdValvolev(i) = Rs1.Item("id_art") Then
-                    Trovato = True
-                    Exit For
-                End If
+            ' The language-specific attribute table is joined six times, once per alias. Every article
+            ' comes back once per combination of its matching attribute rows, which is why results are
+            ' de-duplicated by id_art below.
+            Strsql = "SELECT BD1.ID_FAM, BD1.ID_ART," & NomeFileBH1 & ".ID_ITEM," & NomeFileBH1 & ".VALORE, BH1_1.ID_ITEM, BH1_1.VALORE, BH1_2.ID_ITEM, BH1_2.VALORE, BH1_3.ID_ITEM, BH1_3.VALORE, BH1_4.ID_ITEM, BH1_4.VALORE, BH1_5.ID_ITEM, BH1_5.VALORE "
+            Strsql = Strsql & " FROM (((((BD1 INNER JOIN " & NomeFileBH1 & " ON BD1.ID_ART = " & NomeFileBH1 & ".ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_1 ON BD1.ID_ART = BH1_1.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_2 ON BD1.ID_ART = BH1_2.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_3 ON BD1.ID_ART = BH1_3.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_4 ON BD1.ID_ART = BH1_4.ID_ART) INNER JOIN " & NomeFileBH1 & " AS BH1_5 ON BD1.ID_ART = BH1_5.ID_ART "
+            Strsql = Strsql & " WHERE ( BD1.id_fam =" & IndFam
+            For INT1 = 2 To IndFamiglieValvole.GetUpperBound(0)
+                IndFam = IndFamiglieValvole(INT1)
+                Strsql = Strsql & " or  bd1.id_fam= " & IndFam
             Next
+            DaiIndiciParametri("Portata")
 
-            ' The duplicate check runs before the pressure check. A row of an article that fails
-            ' on pressure adds nothing, so a later row of the same article is tested again and can
-            ' still add it.
-            If Not Trovato Then ' Id_art diverso da precedente
+            ' PortataSel is turned into text with the current culture, so a decimal comma is swapped
+            ' for a point to give a valid SQL literal, e.g. 2,5 becomes 2.5. AND binds tighter than
+            ' OR, so each item/value pair is tested together.
+            Strsql = Strsql & ") and (" & NomeFileBH1 & ".ID_ITEM=" & IndiciParametri(1) & " AND csng(" & NomeFileBH1 & ".VALORE) >=" & Replace(PortataSel, ",", ".")
+            For INT1 = 2 To NumeroIndiciParametri
+                Strsql = Strsql & " or " & NomeFileBH1 & ".ID_ITEM=" & IndiciParametri(INT1) & " AND csng(" & NomeFileBH1 & ".VALORE) >=" & Replace(PortataSel, ",", ".")
+            Next
+            Strsql = Strsql & ")"
 
-                PressioneSup = 9999999
-                ' Items 141 and 182 hold a pressure range as text, and the part after "÷" is taken
-                ' as the upper bound, e.g. "2 ÷ 10" gives 10. Every other row keeps 9999999,
-                ' because SQL has already checked its value against PressioneSel. The text is
-                ' turned into a Single using the current culture, and non-numeric text throws
-                ' InvalidCastException.
-                If Rs1.Item("BH1_1.ID_ITEM") = 141 Or Rs1.Item("BH1_1.ID_ITEM") = 182 Then 'Pressione
-                    StringaAppoggio1 = Rs1.Item("BH1_1.valore")
-                    Ind = InStr(StringaAppoggio1, "÷")
-                    If Ind <> 0 Then PressioneSup = Mid(StringaAppoggio1, Ind + 1)
-                End If
-                If PressioneSup >= PressioneSel Then
-                    'Leggo Codice
-                    IndFam = Rs1.Item("id_art")
-                    StringaAppoggio2 = ""
-                    StringaAppoggio2 = StringaAppoggio2 + " SELECT * "
-                    StringaAppoggio2 = StringaAppoggio2 + " from  " & NomeFileB00 & " where id_art=" & IndFam
-                    Cmd2 = New OleDb.OleDbCommand(StringaAppoggio2, DbcCalreVan)
-                    Rs2 = Cmd2.ExecuteReader
-                    While Rs2.Read
-                        codart = Rs2.Item("cod_art")
-                        descrci = ""
-                        If Not IsDBNull(Rs2.Item("descri_lunga")) Then
-                            descrci = Rs2.Item("descri_lunga")
-                        End If
-                        ' One entry is added per B00 row. Later steps in this iteration write to
-                        ' the last added entry, NumeroValvole.
-                        NumeroValvole = NumeroValvole + 1
-                        ReDim Preserve IdValvolev(NumeroValvole)
-                        ReDim Preserve CodiciValvole(NumeroValvole)
-                        ReDim Preserve DescrizioneValvolav(NumeroValvole)
-                        ReDim Preserve PortataNominalev(NumeroValvole)
-                        ReDim Preserve Pressionev(NumeroValvole)
-                        ReDim Preserve PressioneVS(NumeroValvole)
-                        ReDim Preserve Id_serieValvole(NumeroValvole)
-                        ReDim Preserve Id_serieValvoles(NumeroValvole)
+            DaiIndiciParametri("Pressione")
+            Strsql = Strsql & "AND ((BH1_1.ID_ITEM=" & IndiciParametri(1) & " AND csng(BH1_1.VALORE) >=" & Replace(PressioneSel, ",", ".") & ")"
+            For INT1 = 2 To NumeroIndiciParametri
+                Strsql = Strsql & " or ( BH1_1.ID_ITEM=" & IndiciParametri(INT1) & " AND csng(BH1_1.VALORE) >=" & Replace(PressioneSel, ",", ".") & ")"
+            Next
+            ' Items 141 and 182 pass with any value. Their range text can't be compared in SQL, so the
+            ' upper bound is checked after reading.
+            Strsql = Strsql & " or ( BH1_1.ID_ITEM=141  )"
+            Strsql = Strsql & " or ( BH1_1.ID_ITEM=182 )"
+            Strsql = Strsql & ")"
+            Strsql = Strsql & " order by bd1.id_art"
 
-                        CodiciValvole(NumeroValvole) = codart
-                        DescrizioneValvolav(NumeroValvole) = descrci
-                        IdValvolev(NumeroValvole) = Rs2.Item("id_art")
-                        Id_serieValvole(NumeroValvole) = 0
-                        Id_serieValvoles(NumeroValvole) = ""
-                    End While
-                    Rs2.Close()
+            Cmd1 = New OleDb.OleDbCommand(Strsql, DbcCalreVan)
+            Rs1 = Cmd1.ExecuteReader
+            While Rs1.Read
+                StringaAppoggio1 = ""
+                PressioneSup = 0
+                Trovato = False
 
-                    StringaAppoggio2 = ""
-                    StringaAppoggio2 = StringaAppoggio2 + " SELECT * "
-                    StringaAppoggio2 = StringaAppoggio2 + " from  " & NomeFileBH1 & " where id_art=" & IndFam
-                    Cmd2 = New OleDb.OleDbCommand(StringaAppoggio2, DbcCalreVan)
-                    Rs2 = Cmd2.ExecuteReader
+                'Se è già presente Id_art in lista
+                For i = 1 To NumeroValvole
+                    If IdValvolev(i) = Rs1.Item("id_art") Then
+                        Trovato = True
+                        Exit For
+                    End If
+                Next
 
-                    While Rs2.Read
-                        For NumInt = 0 To IndParametriPerValvole.GetUpperBound(0)
-                            ' This is true only at positions that hold "Portata" (items 4, 41 and
-                            ' 132). The first of them that equals the row's id_item gives the
-                            ' nominal flow.
-                            If VerificaIndiceParametro("Portata", NumInt) = IndParametriPerValvole(NumInt) Then
-                                If Rs2.Item("id_item") = IndParametriPerValvole(NumInt) Then
-                                    PortataNominalev(NumeroValvole) = Rs2.Item("valore")
-                                    Exit For
-                                End If
+                ' The duplicate check runs before the pressure check. A row of an article that fails
+                ' on pressure adds nothing, so a later row of the same article is tested again and can
+                ' still add it.
+                If Not Trovato Then ' Id_art diverso da precedente
+
+                    PressioneSup = 9999999
+                    ' Items 141 and 182 hold a pressure range as text, and the part after "÷" is taken
+                    ' as the upper bound, e.g. "2 ÷ 10" gives 10. Every other row keeps 9999999,
+                    ' because SQL has already checked its value against PressioneSel. The text is
+                    ' turned into a Single using the current culture, and non-numeric text throws
+                    ' InvalidCastException.
+                    If Rs1.Item("BH1_1.ID_ITEM") = 141 Or Rs1.Item("BH1_1.ID_ITEM") = 182 Then 'Pressione
+                        StringaAppoggio1 = Rs1.Item("BH1_1.valore")
+                        Ind = InStr(StringaAppoggio1, "÷")
+                        If Ind <> 0 Then PressioneSup = Mid(StringaAppoggio1, Ind + 1)
+                    End If
+                    If PressioneSup >= PressioneSel Then
+                        'Leggo Codice
+                        IndFam = Rs1.Item("id_art")
+                        StringaAppoggio2 = ""
+                        StringaAppoggio2 = StringaAppoggio2 + " SELECT * "
+                        StringaAppoggio2 = StringaAppoggio2 + " from  " & NomeFileB00 & " where id_art=" & IndFam
+                        Cmd2 = New OleDb.OleDbCommand(StringaAppoggio2, DbcCalreVan)
+                        Rs2 = Cmd2.ExecuteReader
+                        While Rs2.Read
+                            codart = Rs2.Item("cod_art")
+                            descrci = ""
+                            If Not IsDBNull(Rs2.Item("descri_lunga")) Then
+                                descrci = Rs2.Item("descri_lunga")
                             End If
-                        Next NumInt
+                            ' One entry is added per B00 row. Later steps in this iteration write to
+                            ' the last added entry, NumeroValvole.
+                            NumeroValvole = NumeroValvole + 1
+                            ReDim Preserve IdValvolev(NumeroValvole)
+                            ReDim Preserve CodiciValvole(NumeroValvole)
+                            ReDim Preserve DescrizioneValvolav(NumeroValvole)
+                            ReDim Preserve PortataNominalev(NumeroValvole)
+                            ReDim Preserve Pressionev(NumeroValvole)
+                            ReDim Preserve PressioneVS(NumeroValvole)
+                            ReDim Preserve Id_serieValvole(NumeroValvole)
+                            ReDim Preserve Id_serieValvoles(NumeroValvole)
 
-                        If Rs2.Item("id_item") = DaiIndiceParametro("Pressione") Then
-                            Pressionev(NumeroValvole) = Rs2.Item("valore")
-                        End If
-                        ' When no numeric pressure has been read yet, the range text read from
-                        ' BH1_1 is kept instead. It stays empty for rows that were not items 141
-                        ' or 182.
-                        If Pressionev(NumeroValvole) = 0 And PressioneSup <> 0 Then
-                            PressioneVS(NumeroValvole) = StringaAppoggio1
-                        End If
-                    End While
-                    Rs2.Close()
+                            CodiciValvole(NumeroValvole) = codart
+                            DescrizioneValvolav(NumeroValvole) = descrci
+                            IdValvolev(NumeroValvole) = Rs2.Item("id_art")
+                            Id_serieValvole(NumeroValvole) = 0
+                            Id_serieValvoles(NumeroValvole) = ""
+                        End While
+                        Rs2.Close()
 
-                    NomeFileD1 = "D1" & Mid(Traduci.LinguaInUso, 1, 1)
-                    StringaAppoggio2 = ""
-                    StringaAppoggio2 = "SELECT BD1.ID_ART, " & NomeFileD1 & ".TIPOFAM, " & NomeFileD1 & ".ID_FAM FROM BD1 INNER JOIN " & NomeFileD1 & " ON BD1.ID_FAM = " & NomeFileD1 & ".ID_FAM "
-                    StringaAppoggio2 = StringaAppoggio2 + " WHERE id_art=" & IndFam & " and " & NomeFileD1 & ".TIPOFAM='CV'"
-                    Cmd2 = New OleDb.OleDbCommand(StringaAppoggio2, DbcCalreVan)
-                    Rs2 = Cmd2.ExecuteReader
-                    Dim Padres As Long
-                    Padres = 0
-                    While Rs2.Read()
-                        Padres = Rs2.Item("id_fam")
+                        StringaAppoggio2 = ""
+                        StringaAppoggio2 = StringaAppoggio2 + " SELECT * "
+                        StringaAppoggio2 = StringaAppoggio2 + " from  " & NomeFileBH1 & " where id_art=" & IndFam
+                        Cmd2 = New OleDb.OleDbCommand(StringaAppoggio2, DbcCalreVan)
+                        Rs2 = Cmd2.ExecuteReader
 
-                        NomeFileBd1 = "Kbd"
-                        ' Strsql is reused here. The main query was already executed, so
-                        ' overwriting the string does not affect Rs1.
-                        Strsql = "Select * from " & NomeFileBd1 & " where id_item=" & Padres & " and id_file='D01'"
-                        Cmd3 = New OleDb.OleDbCommand(Strsql, DbcCalreVan)
-                        Rs3 = Cmd3.ExecuteReader
-                        While Rs3.Read
-                            ' Each distinct id_serie is appended to a "-" separated string, e.g.
-                            ' "12-15", while Id_serieValvole keeps only the last one read.
-                            If InStr("-" & Id_serieValvoles(NumeroValvole) & "-", "-" & Rs3.Item("id_serie") & "-") = 0 Then
-
-                                Id_serieValvole(NumeroValvole) = Rs3.Item("id_serie")
-
-                                If Id_serieValvoles(NumeroValvole) = "" Then
-                                    Id_serieValvoles(NumeroValvole) = Rs3.Item("id_serie")
-                                Else
-                                    Id_serieValvoles(NumeroValvole) = Id_serieValvoles(NumeroValvole) & "-" & Rs3.Item("id_serie")
+                        While Rs2.Read
+                            For NumInt = 0 To IndParametriPerValvole.GetUpperBound(0)
+                                ' This is true only at positions that hold "Portata" (items 4, 41 and
+                                ' 132). The first of them that equals the row's id_item gives the
+                                ' nominal flow.
+                                If VerificaIndiceParametro("Portata", NumInt) = IndParametriPerValvole(NumInt) Then
+                                    If Rs2.Item("id_item") = IndParametriPerValvole(NumInt) Then
+                                        PortataNominalev(NumeroValvole) = Rs2.Item("valore")
+                                        Exit For
+                                    End If
                                 End If
+                            Next NumInt
+
+                            If Rs2.Item("id_item") = DaiIndiceParametro("Pressione") Then
+                                Pressionev(NumeroValvole) = Rs2.Item("valore")
+                            End If
+                            ' When no numeric pressure has been read yet, the range text read from
+                            ' BH1_1 is kept instead. It stays empty for rows that were not items 141
+                            ' or 182.
+                            If Pressionev(NumeroValvole) = 0 And PressioneSup <> 0 Then
+                                PressioneVS(NumeroValvole) = StringaAppoggio1
                             End If
                         End While
-                        Rs3.Close()
-                    End While
-                    Rs2.Close()
+                        Rs2.Close()
+
+                        NomeFileD1 = "D1" & Mid(Traduci.LinguaInUso, 1, 1)
+                        StringaAppoggio2 = ""
+                        StringaAppoggio2 = "SELECT BD1.ID_ART, " & NomeFileD1 & ".TIPOFAM, " & NomeFileD1 & ".ID_FAM FROM BD1 INNER JOIN " & NomeFileD1 & " ON BD1.ID_FAM = " & NomeFileD1 & ".ID_FAM "
+                        StringaAppoggio2 = StringaAppoggio2 + " WHERE id_art=" & IndFam & " and " & NomeFileD1 & ".TIPOFAM='CV'"
+                        Cmd2 = New OleDb.OleDbCommand(StringaAppoggio2, DbcCalreVan)
+                        Rs2 = Cmd2.ExecuteReader
+                        Dim Padres As Long
+                        Padres = 0
+                        While Rs2.Read()
+                            Padres = Rs2.Item("id_fam")
+
+                            NomeFileBd1 = "Kbd"
+                            ' Strsql is reused here. The main query was already executed, so
+                            ' overwriting the string does not affect Rs1.
+                            Strsql = "Select * from " & NomeFileBd1 & " where id_item=" & Padres & " and id_file='D01'"
+                            Cmd3 = New OleDb.OleDbCommand(Strsql, DbcCalreVan)
+                            Rs3 = Cmd3.ExecuteReader
+                            While Rs3.Read
+                                ' Each distinct id_serie is appended to a "-" separated string, e.g.
+                                ' "12-15", while Id_serieValvole keeps only the last one read.
+                                If InStr("-" & Id_serieValvoles(NumeroValvole) & "-", "-" & Rs3.Item("id_serie") & "-") = 0 Then
+
+                                    Id_serieValvole(NumeroValvole) = Rs3.Item("id_serie")
+
+                                    If Id_serieValvoles(NumeroValvole) = "" Then
+                                        Id_serieValvoles(NumeroValvole) = Rs3.Item("id_serie")
+                                    Else
+                                        Id_serieValvoles(NumeroValvole) = Id_serieValvoles(NumeroValvole) & "-" & Rs3.Item("id_serie")
+                                    End If
+                                End If
+                            End While
+                            Rs3.Close()
+                        End While
+                        Rs2.Close()
+                    End If
                 End If
-            End If
-        End While
-        Rs1.Close()
+            End While
+            Rs1.Close()
 
         Finally
             DbcCalreVan.Close()

@@ -110,115 +110,115 @@ Public Class gruppiClasse1
         cnAccess.Open()
         Try
 
-        StringaPressioneMonte = "99"
-        StringaPressioneMonteAlta = "99"
+            StringaPressioneMonte = "99"
+            StringaPressioneMonteAlta = "99"
 
-        ' Only gauge pressures from 2 to 20 name a column. Any other value leaves the name as
-        ' "99".
-        Select Case PressioneManometricaMonte
-            Case 2
-                StringaPressioneMonte = "P2"
-            Case 3
-                StringaPressioneMonte = "P3"
-            Case 4
-                StringaPressioneMonte = "P4"
-            Case 5
-                StringaPressioneMonte = "P5"
-            Case 6
-                StringaPressioneMonte = "P6"
-            Case 7
-                StringaPressioneMonte = "P7"
-            Case 8
-                StringaPressioneMonte = "P8"
-            Case 9
-                StringaPressioneMonte = "P9"
-            Case 10
-                StringaPressioneMonte = "P10"
-            Case 11
-                StringaPressioneMonte = "P11"
-            Case 12
-                StringaPressioneMonte = "P12"
-            Case 13
-                StringaPressioneMonte = "P13"
-            Case 14
-                StringaPressioneMonte = "P14"
-            Case 15
-                StringaPressioneMonte = "P15"
-            Case 16
-                StringaPressioneMonte = "P16"
-            Case 17
-                StringaPressioneMonte = "P17"
-            Case 18
-                StringaPressioneMonte = "P18"
-            Case 19
-                StringaPressioneMonte = "P19"
-            Case 20
-                StringaPressioneMonte = "P20"
-        End Select
+            ' Only gauge pressures from 2 to 20 name a column. Any other value leaves the name as
+            ' "99".
+            Select Case PressioneManometricaMonte
+                Case 2
+                    StringaPressioneMonte = "P2"
+                Case 3
+                    StringaPressioneMonte = "P3"
+                Case 4
+                    StringaPressioneMonte = "P4"
+                Case 5
+                    StringaPressioneMonte = "P5"
+                Case 6
+                    StringaPressioneMonte = "P6"
+                Case 7
+                    StringaPressioneMonte = "P7"
+                Case 8
+                    StringaPressioneMonte = "P8"
+                Case 9
+                    StringaPressioneMonte = "P9"
+                Case 10
+                    StringaPressioneMonte = "P10"
+                Case 11
+                    StringaPressioneMonte = "P11"
+                Case 12
+                    StringaPressioneMonte = "P12"
+                Case 13
+                    StringaPressioneMonte = "P13"
+                Case 14
+                    StringaPressioneMonte = "P14"
+                Case 15
+                    StringaPressioneMonte = "P15"
+                Case 16
+                    StringaPressioneMonte = "P16"
+                Case 17
+                    StringaPressioneMonte = "P17"
+                Case 18
+                    StringaPressioneMonte = "P18"
+                Case 19
+                    StringaPressioneMonte = "P19"
+                Case 20
+                    StringaPressioneMonte = "P20"
+            End Select
 
-        Select Case PressioneManometricaMonteAlta
-            Case 2
-                StringaPressioneMonteAlta = "P2"
-            Case 3
-                StringaPressioneMonteAlta = "P3"
-            Case 4
-                StringaPressioneMonteAlta = "P4"
-            Case 5
-                StringaPressioneMonteAlta = "P5"
-            Case 6
-                StringaPressioneMonteAlta = "P6"
-            Case 7
-                StringaPressioneMonteAlta = "P7"
-            Case 8
-                StringaPressioneMonteAlta = "P8"
-            Case 9
-                StringaPressioneMonteAlta = "P9"
-            Case 10
-                StringaPressioneMonteAlta = "P10"
-            Case 11
-                StringaPressioneMonteAlta = "P11"
-            Case 12
-                StringaPressioneMonteAlta = "P12"
-            Case 13
-                StringaPressioneMonteAlta = "P13"
-            Case 14
-                StringaPressioneMonteAlta = "P14"
-            Case 15
-                StringaPressioneMonteAlta = "P15"
-            Case 16
-                StringaPressioneMonteAlta = "P16"
-            Case 17
-                StringaPressioneMonteAlta = "P17"
-            Case 18
-                StringaPressioneMonteAlta = "P18"
-            Case 19
-                StringaPressioneMonteAlta = "P19"
-            Case 20
-                StringaPressioneMonteAlta = "P20"
-        End Select
+            Select Case PressioneManometricaMonteAlta
+                Case 2
+                    StringaPressioneMonteAlta = "P2"
+                Case 3
+                    StringaPressioneMonteAlta = "P3"
+                Case 4
+                    StringaPressioneMonteAlta = "P4"
+                Case 5
+                    StringaPressioneMonteAlta = "P5"
+                Case 6
+                    StringaPressioneMonteAlta = "P6"
+                Case 7
+                    StringaPressioneMonteAlta = "P7"
+                Case 8
+                    StringaPressioneMonteAlta = "P8"
+                Case 9
+                    StringaPressioneMonteAlta = "P9"
+                Case 10
+                    StringaPressioneMonteAlta = "P10"
+                Case 11
+                    StringaPressioneMonteAlta = "P11"
+                Case 12
+                    StringaPressioneMonteAlta = "P12"
+                Case 13
+                    StringaPressioneMonteAlta = "P13"
+                Case 14
+                    StringaPressioneMonteAlta = "P14"
+                Case 15
+                    StringaPressioneMonteAlta = "P15"
+                Case 16
+                    StringaPressioneMonteAlta = "P16"
+                Case 17
+                    StringaPressioneMonteAlta = "P17"
+                Case 18
+                    StringaPressioneMonteAlta = "P18"
+                Case 19
+                    StringaPressioneMonteAlta = "P19"
+                Case 20
+                    StringaPressioneMonteAlta = "P20"
+            End Select
 
-        Dim Selezione As String = "SELECT * from portatadeltap05bar where gruppo=? and famiglia=? and componente=? order by pregolata"
-        Dim cmd As New OleDbCommand(Selezione, cnAccess)
-        cmd.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
-        cmd.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
-        cmd.Parameters.AddWithValue("@componente", If(Componente, ""))
-        Dim rdr As OleDbDataReader = cmd.ExecuteReader()
+            Dim Selezione As String = "SELECT * from portatadeltap05bar where gruppo=? and famiglia=? and componente=? order by pregolata"
+            Dim cmd As New OleDbCommand(Selezione, cnAccess)
+            cmd.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
+            cmd.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
+            cmd.Parameters.AddWithValue("@componente", If(Componente, ""))
+            Dim rdr As OleDbDataReader = cmd.ExecuteReader()
 
-        'Tento il primo tentativo lavorando con gli interi
-        While rdr.Read()
+            'Tento il primo tentativo lavorando con gli interi
+            While rdr.Read()
 
-            ' Every row whose pregolata equals the rounded pressure overwrites the pair, so the
-            ' last match counts. With no match both values stay 0, the average is 0, and any
-            ' positive flow fails the check.
-            If rdr("pregolata") = PressioneUtile05alta AndAlso StringaPressioneMonte <> "99" AndAlso StringaPressioneMonteAlta <> "99" Then
-                PressioneutileBassa = rdr(StringaPressioneMonte)
-                PressioneutileAlta = rdr(StringaPressioneMonteAlta)
-            End If
-        End While
+                ' Every row whose pregolata equals the rounded pressure overwrites the pair, so the
+                ' last match counts. With no match both values stay 0, the average is 0, and any
+                ' positive flow fails the check.
+                If rdr("pregolata") = PressioneUtile05alta AndAlso StringaPressioneMonte <> "99" AndAlso StringaPressioneMonteAlta <> "99" Then
+                    PressioneutileBassa = rdr(StringaPressioneMonte)
+                    PressioneutileAlta = rdr(StringaPressioneMonteAlta)
+                End If
+            End While
 
-        'Interpolo
-        PressioneutileBassa = PressioneutileBassa + (PressioneutileAlta - PressioneutileBassa) / 2
-        rdr.Close()
+            'Interpolo
+            PressioneutileBassa = PressioneutileBassa + (PressioneutileAlta - PressioneutileBassa) / 2
+            rdr.Close()
 
         Finally
             cnAccess.Close()
@@ -253,110 +253,110 @@ Public Class gruppiClasse1
         cnAccess.Open()
         Try
 
-        StringaPressioneMonte = "99"
-        StringaPressioneMonteAlta = "99"
+            StringaPressioneMonte = "99"
+            StringaPressioneMonteAlta = "99"
 
-        Select Case PressioneManometricaMonte
-            Case 2
-                StringaPressioneMonte = "P2"
-            Case 3
-                StringaPressioneMonte = "P3"
-            Case 4
-                StringaPressioneMonte = "P4"
-            Case 5
-                StringaPressioneMonte = "P5"
-            Case 6
-                StringaPressioneMonte = "P6"
-            Case 7
-                StringaPressioneMonte = "P7"
-            Case 8
-                StringaPressioneMonte = "P8"
-            Case 9
-                StringaPressioneMonte = "P9"
-            Case 10
-                StringaPressioneMonte = "P10"
-            Case 11
-                StringaPressioneMonte = "P11"
-            Case 12
-                StringaPressioneMonte = "P12"
-            Case 13
-                StringaPressioneMonte = "P13"
-            Case 14
-                StringaPressioneMonte = "P14"
-            Case 15
-                StringaPressioneMonte = "P15"
-            Case 16
-                StringaPressioneMonte = "P16"
-            Case 17
-                StringaPressioneMonte = "P17"
-            Case 18
-                StringaPressioneMonte = "P18"
-            Case 19
-                StringaPressioneMonte = "P19"
-            Case 20
-                StringaPressioneMonte = "P20"
-        End Select
+            Select Case PressioneManometricaMonte
+                Case 2
+                    StringaPressioneMonte = "P2"
+                Case 3
+                    StringaPressioneMonte = "P3"
+                Case 4
+                    StringaPressioneMonte = "P4"
+                Case 5
+                    StringaPressioneMonte = "P5"
+                Case 6
+                    StringaPressioneMonte = "P6"
+                Case 7
+                    StringaPressioneMonte = "P7"
+                Case 8
+                    StringaPressioneMonte = "P8"
+                Case 9
+                    StringaPressioneMonte = "P9"
+                Case 10
+                    StringaPressioneMonte = "P10"
+                Case 11
+                    StringaPressioneMonte = "P11"
+                Case 12
+                    StringaPressioneMonte = "P12"
+                Case 13
+                    StringaPressioneMonte = "P13"
+                Case 14
+                    StringaPressioneMonte = "P14"
+                Case 15
+                    StringaPressioneMonte = "P15"
+                Case 16
+                    StringaPressioneMonte = "P16"
+                Case 17
+                    StringaPressioneMonte = "P17"
+                Case 18
+                    StringaPressioneMonte = "P18"
+                Case 19
+                    StringaPressioneMonte = "P19"
+                Case 20
+                    StringaPressioneMonte = "P20"
+            End Select
 
-        Select Case PressioneManometricaMonteAlta
-            Case 2
-                StringaPressioneMonteAlta = "P2"
-            Case 3
-                StringaPressioneMonteAlta = "P3"
-            Case 4
-                StringaPressioneMonteAlta = "P4"
-            Case 5
-                StringaPressioneMonteAlta = "P5"
-            Case 6
-                StringaPressioneMonteAlta = "P6"
-            Case 7
-                StringaPressioneMonteAlta = "P7"
-            Case 8
-                StringaPressioneMonteAlta = "P8"
-            Case 9
-                StringaPressioneMonteAlta = "P9"
-            Case 10
-                StringaPressioneMonteAlta = "P10"
-            Case 11
-                StringaPressioneMonteAlta = "P11"
-            Case 12
-                StringaPressioneMonteAlta = "P12"
-            Case 13
-                StringaPressioneMonteAlta = "P13"
-            Case 14
-                StringaPressioneMonteAlta = "P14"
-            Case 15
-                StringaPressioneMonteAlta = "P15"
-            Case 16
-                StringaPressioneMonteAlta = "P16"
-            Case 17
-                StringaPressioneMonteAlta = "P17"
-            Case 18
-                StringaPressioneMonteAlta = "P18"
-            Case 19
-                StringaPressioneMonteAlta = "P19"
-            Case 20
-                StringaPressioneMonteAlta = "P20"
-        End Select
+            Select Case PressioneManometricaMonteAlta
+                Case 2
+                    StringaPressioneMonteAlta = "P2"
+                Case 3
+                    StringaPressioneMonteAlta = "P3"
+                Case 4
+                    StringaPressioneMonteAlta = "P4"
+                Case 5
+                    StringaPressioneMonteAlta = "P5"
+                Case 6
+                    StringaPressioneMonteAlta = "P6"
+                Case 7
+                    StringaPressioneMonteAlta = "P7"
+                Case 8
+                    StringaPressioneMonteAlta = "P8"
+                Case 9
+                    StringaPressioneMonteAlta = "P9"
+                Case 10
+                    StringaPressioneMonteAlta = "P10"
+                Case 11
+                    StringaPressioneMonteAlta = "P11"
+                Case 12
+                    StringaPressioneMonteAlta = "P12"
+                Case 13
+                    StringaPressioneMonteAlta = "P13"
+                Case 14
+                    StringaPressioneMonteAlta = "P14"
+                Case 15
+                    StringaPressioneMonteAlta = "P15"
+                Case 16
+                    StringaPressioneMonteAlta = "P16"
+                Case 17
+                    StringaPressioneMonteAlta = "P17"
+                Case 18
+                    StringaPressioneMonteAlta = "P18"
+                Case 19
+                    StringaPressioneMonteAlta = "P19"
+                Case 20
+                    StringaPressioneMonteAlta = "P20"
+            End Select
 
-        Dim Selezione As String = "SELECT * from portatadeltap1bar where gruppo=? and famiglia=? and componente=? order by pregolata"
-        Dim cmd As New OleDbCommand(Selezione, cnAccess)
-        cmd.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
-        cmd.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
-        cmd.Parameters.AddWithValue("@componente", If(Componente, ""))
-        Dim rdr As OleDbDataReader = cmd.ExecuteReader()
+            Dim Selezione As String = "SELECT * from portatadeltap1bar where gruppo=? and famiglia=? and componente=? order by pregolata"
+            Dim cmd As New OleDbCommand(Selezione, cnAccess)
+            cmd.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
+            cmd.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
+            cmd.Parameters.AddWithValue("@componente", If(Componente, ""))
+            Dim rdr As OleDbDataReader = cmd.ExecuteReader()
 
-        'Tento il primo tentativo lavorando con gli interi
-        While rdr.Read()
-            If rdr("pregolata") = PressioneUtile1alta AndAlso StringaPressioneMonte <> "99" AndAlso StringaPressioneMonteAlta <> "99" Then
-                PressioneutileBassa = rdr(StringaPressioneMonte)
-                PressioneutileAlta = rdr(StringaPressioneMonteAlta)
-            End If
-        End While
+            'Tento il primo tentativo lavorando con gli interi
+            While rdr.Read()
+                If rdr("pregolata") = PressioneUtile1alta AndAlso StringaPressioneMonte <> "99" AndAlso StringaPressioneMonteAlta <> "99" Then
+                    PressioneutileBassa = rdr(StringaPressioneMonte)
+                    PressioneutileAlta = rdr(StringaPressioneMonteAlta)
+                End If
+            End While
 
 
-        'Interpolo
-        PressioneutileBassa = PressioneutileBassa + (PressioneutileAlta - PressioneutileBassa) / 2
-        rdr.Close()
+            'Interpolo
+            PressioneutileBassa = PressioneutileBassa + (PressioneutileAlta - PressioneutileBassa) / 2
+            rdr.Close()
         Finally
             cnAccess.Close()
         End Try
@@ -390,43 +390,43 @@ Public Class gruppiClasse1
         Try
 
 
-        Flag2 = False
-        'Riempe set di dati con sceta di tubo partendo dal piu piccolo
-        Dim sqlRisultati As String = "SELECT * from conduttanza order by dinterno"
-        Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
-        Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
+            Flag2 = False
+            'Riempe set di dati con sceta di tubo partendo dal piu piccolo
+            Dim sqlRisultati As String = "SELECT * from conduttanza order by dinterno"
+            Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
+            Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
 
-        ' Rows come in increasing inner diameter, and the loop stops at the first one that keeps
-        ' the end pressure. So there is at most one result, and it is the smallest bore. And
-        ' evaluates both operands, so one more row is read after a match; that row is not used.
-        While rdrRisultati.Read() And Flag2 = False
+            ' Rows come in increasing inner diameter, and the loop stops at the first one that keeps
+            ' the end pressure. So there is at most one result, and it is the smallest bore. And
+            ' evaluates both operands, so one more row is read after a match; that row is not used.
+            While rdrRisultati.Read() And Flag2 = False
 
 
-            DiametroInterno = rdrRisultati("dinterno")
+                DiametroInterno = rdrRisultati("dinterno")
 
-            'Calcolo la pressione ingresso tubi
-            CalcolaPerditaPressioneTubi((PressioneDiLinea + 1), LunghezzaTubiGruppi, NumeroRaccordiGruppi, PortataErogataGruppi, DiametroInterno, PressioneIngressoTubo, ErroredelCalcolo)
+                'Calcolo la pressione ingresso tubi
+                CalcolaPerditaPressioneTubi((PressioneDiLinea + 1), LunghezzaTubiGruppi, NumeroRaccordiGruppi, PortataErogataGruppi, DiametroInterno, PressioneIngressoTubo, ErroredelCalcolo)
 
-            If ErroredelCalcolo = False Then
-                ' The loss formula took the line pressure as absolute (gauge + 1). The drop is a
-                ' difference, so subtracting it from the gauge line pressure is still valid.
-                If PressioneDiLinea - PressioneIngressoTubo >= PressioneAValle Then
-                    Flag2 = True
-                    Nrisultati += 1
+                If ErroredelCalcolo = False Then
+                    ' The loss formula took the line pressure as absolute (gauge + 1). The drop is a
+                    ' difference, so subtracting it from the gauge line pressure is still valid.
+                    If PressioneDiLinea - PressioneIngressoTubo >= PressioneAValle Then
+                        Flag2 = True
+                        Nrisultati += 1
 
-                    ReDim Preserve GruppiRisultati(Nrisultati)
-                    ReDim Preserve FamiglieRisultati(Nrisultati)
-                    ReDim Preserve TubiRisultati(Nrisultati)
+                        ReDim Preserve GruppiRisultati(Nrisultati)
+                        ReDim Preserve FamiglieRisultati(Nrisultati)
+                        ReDim Preserve TubiRisultati(Nrisultati)
 
-                    TubiRisultati(Nrisultati) = DiametroInterno
+                        TubiRisultati(Nrisultati) = DiametroInterno
 
+                    End If
                 End If
-            End If
 
 
-        End While
+            End While
 
-        rdrRisultati.Close()
+            rdrRisultati.Close()
         Finally
             cnnEasy.Close()
         End Try
@@ -459,111 +459,111 @@ Public Class gruppiClasse1
         cnnEasy.Open()
         Try
 
-        'Estraggo dei gruppi con un unico risultato
-        SelectUnicoGruppo = "select gruppo from gruppi group by gruppo order by gruppo"
-        Dim cmdUnicoGruppo As New OleDbCommand(SelectUnicoGruppo, cnnEasy)
-        Dim rdrUnicoGruppo As OleDbDataReader = cmdUnicoGruppo.ExecuteReader()
+            'Estraggo dei gruppi con un unico risultato
+            SelectUnicoGruppo = "select gruppo from gruppi group by gruppo order by gruppo"
+            Dim cmdUnicoGruppo As New OleDbCommand(SelectUnicoGruppo, cnnEasy)
+            Dim rdrUnicoGruppo As OleDbDataReader = cmdUnicoGruppo.ExecuteReader()
 
-        While rdrUnicoGruppo.Read()
-            Gruppo = rdrUnicoGruppo("gruppo")
-            ' This is reset for each group, so each group adds at most one result.
-            Flag2 = False
-            Dim Condizione As Boolean = True
-            ' A group qualifies only if every chosen component has a row in it with nonzero
-            ' valoreb and valorec, in any family. A single missing component drops the whole
-            ' group.
-            For i As Integer = 1 To 10
-                If Not ComposizioneGruppo(i) = "" Then
-                    Dim StringaGruppoPerVerificaRegolatore As String = "SELECT * from gruppi where gruppo=? and componente=? and valoreb <> 0 and valorec <> 0 "
-                    Dim cmdGruppoPerVerificaRegolatore As New OleDbCommand(StringaGruppoPerVerificaRegolatore, cnnEasy)
-                    cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@gruppo", Gruppo)
-                    cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@componente", ComposizioneGruppo(i))
-                    Dim rdrGruppoPerVerificaRegolatore As OleDbDataReader = cmdGruppoPerVerificaRegolatore.ExecuteReader()
+            While rdrUnicoGruppo.Read()
+                Gruppo = rdrUnicoGruppo("gruppo")
+                ' This is reset for each group, so each group adds at most one result.
+                Flag2 = False
+                Dim Condizione As Boolean = True
+                ' A group qualifies only if every chosen component has a row in it with nonzero
+                ' valoreb and valorec, in any family. A single missing component drops the whole
+                ' group.
+                For i As Integer = 1 To 10
+                    If Not ComposizioneGruppo(i) = "" Then
+                        Dim StringaGruppoPerVerificaRegolatore As String = "SELECT * from gruppi where gruppo=? and componente=? and valoreb <> 0 and valorec <> 0 "
+                        Dim cmdGruppoPerVerificaRegolatore As New OleDbCommand(StringaGruppoPerVerificaRegolatore, cnnEasy)
+                        cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@gruppo", Gruppo)
+                        cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@componente", ComposizioneGruppo(i))
+                        Dim rdrGruppoPerVerificaRegolatore As OleDbDataReader = cmdGruppoPerVerificaRegolatore.ExecuteReader()
 
-                    If rdrGruppoPerVerificaRegolatore.HasRows = False Then
-                        Condizione = False
-                    End If
-                    rdrGruppoPerVerificaRegolatore.Close()
-                End If
-            Next
-
-            If Condizione = True Then
-
-                'Estraggo le famiglie che soddisfano dal punto di vista delle pressione massima
-                StringaCercaFamiglie = "SELECT gruppo,ordine,famiglia from gruppi where gruppo=? group by gruppo,famiglia,ordine order by famiglia,ordine"
-                ' Families are tried by name, then by ordine. The first family and pipe that pass
-                ' end the group, so this order decides which one is reported.
-                Dim cmdCercaFamiglie As New OleDbCommand(StringaCercaFamiglie, cnnEasy)
-                cmdCercaFamiglie.Parameters.AddWithValue("@gruppo", Gruppo)
-                Dim rdrCercaFamiglie As OleDbDataReader = cmdCercaFamiglie.ExecuteReader()
-
-
-                While rdrCercaFamiglie.Read() And Flag2 = False
-                    Famiglia = rdrCercaFamiglie("famiglia")
-                    Dim PressioneMaxFamiglia As Single = 0
-
-                    'Prendo la Pressione Massima per Famiglia
-                    Dim StringaPressioneMassimaFamiglia As String = "SELECT top 1 * from famiglie where famiglia=? and taglia=? order by maxpressione desc"
-                    Dim cmdPressioneMassimaFamiglia As New OleDbCommand(StringaPressioneMassimaFamiglia, cnnEasy)
-                    ' The famiglie table is matched with the group in its famiglia column and the
-                    ' family in its taglia column.
-                    cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@famiglia", Gruppo)
-                    cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@taglia", Famiglia)
-                    Dim rdrPressioneMassimaFamiglia As OleDbDataReader = cmdPressioneMassimaFamiglia.ExecuteReader()
-
-                    ' Top 1 by maxpressione desc returns the highest rating. The family keeps it
-                    ' only if it is at least the line pressure; otherwise the value stays 0 and
-                    ' the family is skipped at the next test.
-                    While rdrPressioneMassimaFamiglia.Read()
-                        If rdrPressioneMassimaFamiglia("maxpressione") >= PressioneDiLinea Then PressioneMaxFamiglia = rdrPressioneMassimaFamiglia("Maxpressione")
-                    End While
-                    rdrPressioneMassimaFamiglia.Close()
-
-                    If PressioneMaxFamiglia > 0 Then
-                        'Calcolo la Pressione Allineando le linee 
-                        CalcolaPressioneAnteTubo(PortataErogataGruppi, PressioneDiLinea + 1, Gruppo, Famiglia, PLinea, ErrorediCalcolo)
-
-                        If ErrorediCalcolo = False Then 'Prima verifica della linea 
-
-                            'Cerco di scegliere il tubo più piccolo possibile.
-                            'Con Easy si allineano tutti i tubi al valore più grande possibile
-                            StringaruppoTubo = "SELECT * from gruppi_tubi where gruppo=? and famiglia=? order by tubo"
-                            Dim cmdGruppoTubo As New OleDbCommand(StringaruppoTubo, cnnEasy)
-                            cmdGruppoTubo.Parameters.AddWithValue("@gruppo", Gruppo)
-                            cmdGruppoTubo.Parameters.AddWithValue("@famiglia", Famiglia)
-                            Dim rdrGruppoTubo As OleDbDataReader = cmdGruppoTubo.ExecuteReader()
-
-                            ' Pipes are tried from the smallest tubo up, and the first one that
-                            ' passes ends the search for the whole group.
-                            While rdrGruppoTubo.Read() And Flag2 = False
-                                Diametrointerno = rdrGruppoTubo("tubo")
-                                'Calcolo la pressione ingresso tubi
-                                CalcolaPerditaPressioneTubi(PLinea, LunghezzaTubiGruppi, NumeroRaccordiGruppi, PortataErogataGruppi, Diametrointerno, PTubo, ErrorediCalcolo)
-                                If ErrorediCalcolo = False Then 'Seconda verifica della linea 
-                                    ' PLinea is absolute after the unit, so 1 is taken off before
-                                    ' comparing it with the gauge end pressure. For example, 7
-                                    ' absolute with a 0.54 pipe drop gives 5.46 gauge, which is
-                                    ' enough for 5.4 but not for 5.5.
-                                    If PLinea - PTubo - 1 >= PressioneAValle Then
-                                        Flag2 = True
-                                        Nrisultati += 1
-                                        ReDim Preserve GruppiRisultati(Nrisultati)
-                                        ReDim Preserve FamiglieRisultati(Nrisultati)
-                                        ReDim Preserve TubiRisultati(Nrisultati)
-                                        GruppiRisultati(Nrisultati) = Gruppo
-                                        FamiglieRisultati(Nrisultati) = Famiglia
-                                        TubiRisultati(Nrisultati) = Diametrointerno
-                                    End If
-                                End If
-                            End While
-                            rdrGruppoTubo.Close()
+                        If rdrGruppoPerVerificaRegolatore.HasRows = False Then
+                            Condizione = False
                         End If
+                        rdrGruppoPerVerificaRegolatore.Close()
                     End If
-                End While
-                rdrCercaFamiglie.Close()
-            End If
-        End While
-        rdrUnicoGruppo.Close()
+                Next
+
+                If Condizione = True Then
+
+                    'Estraggo le famiglie che soddisfano dal punto di vista delle pressione massima
+                    StringaCercaFamiglie = "SELECT gruppo,ordine,famiglia from gruppi where gruppo=? group by gruppo,famiglia,ordine order by famiglia,ordine"
+                    ' Families are tried by name, then by ordine. The first family and pipe that pass
+                    ' end the group, so this order decides which one is reported.
+                    Dim cmdCercaFamiglie As New OleDbCommand(StringaCercaFamiglie, cnnEasy)
+                    cmdCercaFamiglie.Parameters.AddWithValue("@gruppo", Gruppo)
+                    Dim rdrCercaFamiglie As OleDbDataReader = cmdCercaFamiglie.ExecuteReader()
+
+
+                    While rdrCercaFamiglie.Read() And Flag2 = False
+                        Famiglia = rdrCercaFamiglie("famiglia")
+                        Dim PressioneMaxFamiglia As Single = 0
+
+                        'Prendo la Pressione Massima per Famiglia
+                        Dim StringaPressioneMassimaFamiglia As String = "SELECT top 1 * from famiglie where famiglia=? and taglia=? order by maxpressione desc"
+                        Dim cmdPressioneMassimaFamiglia As New OleDbCommand(StringaPressioneMassimaFamiglia, cnnEasy)
+                        ' The famiglie table is matched with the group in its famiglia column and the
+                        ' family in its taglia column.
+                        cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@famiglia", Gruppo)
+                        cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@taglia", Famiglia)
+                        Dim rdrPressioneMassimaFamiglia As OleDbDataReader = cmdPressioneMassimaFamiglia.ExecuteReader()
+
+                        ' Top 1 by maxpressione desc returns the highest rating. The family keeps it
+                        ' only if it is at least the line pressure; otherwise the value stays 0 and
+                        ' the family is skipped at the next test.
+                        While rdrPressioneMassimaFamiglia.Read()
+                            If rdrPressioneMassimaFamiglia("maxpressione") >= PressioneDiLinea Then PressioneMaxFamiglia = rdrPressioneMassimaFamiglia("Maxpressione")
+                        End While
+                        rdrPressioneMassimaFamiglia.Close()
+
+                        If PressioneMaxFamiglia > 0 Then
+                            'Calcolo la Pressione Allineando le linee 
+                            CalcolaPressioneAnteTubo(PortataErogataGruppi, PressioneDiLinea + 1, Gruppo, Famiglia, PLinea, ErrorediCalcolo)
+
+                            If ErrorediCalcolo = False Then 'Prima verifica della linea 
+
+                                'Cerco di scegliere il tubo più piccolo possibile.
+                                'Con Easy si allineano tutti i tubi al valore più grande possibile
+                                StringaruppoTubo = "SELECT * from gruppi_tubi where gruppo=? and famiglia=? order by tubo"
+                                Dim cmdGruppoTubo As New OleDbCommand(StringaruppoTubo, cnnEasy)
+                                cmdGruppoTubo.Parameters.AddWithValue("@gruppo", Gruppo)
+                                cmdGruppoTubo.Parameters.AddWithValue("@famiglia", Famiglia)
+                                Dim rdrGruppoTubo As OleDbDataReader = cmdGruppoTubo.ExecuteReader()
+
+                                ' Pipes are tried from the smallest tubo up, and the first one that
+                                ' passes ends the search for the whole group.
+                                While rdrGruppoTubo.Read() And Flag2 = False
+                                    Diametrointerno = rdrGruppoTubo("tubo")
+                                    'Calcolo la pressione ingresso tubi
+                                    CalcolaPerditaPressioneTubi(PLinea, LunghezzaTubiGruppi, NumeroRaccordiGruppi, PortataErogataGruppi, Diametrointerno, PTubo, ErrorediCalcolo)
+                                    If ErrorediCalcolo = False Then 'Seconda verifica della linea 
+                                        ' PLinea is absolute after the unit, so 1 is taken off before
+                                        ' comparing it with the gauge end pressure. For example, 7
+                                        ' absolute with a 0.54 pipe drop gives 5.46 gauge, which is
+                                        ' enough for 5.4 but not for 5.5.
+                                        If PLinea - PTubo - 1 >= PressioneAValle Then
+                                            Flag2 = True
+                                            Nrisultati += 1
+                                            ReDim Preserve GruppiRisultati(Nrisultati)
+                                            ReDim Preserve FamiglieRisultati(Nrisultati)
+                                            ReDim Preserve TubiRisultati(Nrisultati)
+                                            GruppiRisultati(Nrisultati) = Gruppo
+                                            FamiglieRisultati(Nrisultati) = Famiglia
+                                            TubiRisultati(Nrisultati) = Diametrointerno
+                                        End If
+                                    End If
+                                End While
+                                rdrGruppoTubo.Close()
+                            End If
+                        End If
+                    End While
+                    rdrCercaFamiglie.Close()
+                End If
+            End While
+            rdrUnicoGruppo.Close()
 
         Finally
             cnnEasy.Close()
@@ -600,105 +600,93 @@ Public Class gruppiClasse1
         cnnEasy.Open()
         Try
 
-        'Estraggo dei gruppi con un unico risultato
-        SelectUnicoGruppo = "select gruppo from gruppi group by gruppo order by gruppo"
-        Dim cmdUnicoGruppo As New OleDbCommand(SelectUnicoGruppo, cnnEasy)
-        Dim rdrUnicoGruppo As OleDbDataReader = cmdUnicoGruppo.ExecuteReader()
+            'Estraggo dei gruppi con un unico risultato
+            SelectUnicoGruppo = "select gruppo from gruppi group by gruppo order by gruppo"
+            Dim cmdUnicoGruppo As New OleDbCommand(SelectUnicoGruppo, cnnEasy)
+            Dim rdrUnicoGruppo As OleDbDataReader = cmdUnicoGruppo.ExecuteReader()
 
-        While rdrUnicoGruppo.Read()
-            Gruppo = rdrUnicoGruppo("gruppo")
-            Dim Condizione As Boolean = True
+            While rdrUnicoGruppo.Read()
+                Gruppo = rdrUnicoGruppo("gruppo")
+                Dim Condizione As Boolean = True
 
-            For i As Integer = 1 To 10
-                ' The regulator slot is left out of this check; its code is passed to the capacity
-                ' tables instead.
-                If Not ComposizioneGruppo(i) = "" And Not i = IndiceRegolatore Then
-                    Dim StringaGruppoPerVerificaRegolatore As String = "SELECT * from gruppi where gruppo=? and componente=? and valoreb <> 0 and valorec <> 0 "
-                    Dim cmdGruppoPerVerificaRegolatore As New OleDbCommand(StringaGruppoPerVerificaRegolatore, cnnEasy)
-                    cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@gruppo", Gruppo)
-                    cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@componente", ComposizioneGruppo(i))
-                    Dim rdrGruppoPerVerificaRegolatore As OleDbDataReader = cmdGruppoPerVerificaRegolatore.ExecuteReader()
+                For i As Integer = 1 To 10
+                    ' The regulator slot is left out of this check; its code is passed to the capacity
+                    ' tables instead.
+                    If Not ComposizioneGruppo(i) = "" And Not i = IndiceRegolatore Then
+                        Dim StringaGruppoPerVerificaRegolatore As String = "SELECT * from gruppi where gruppo=? and componente=? and valoreb <> 0 and valorec <> 0 "
+                        Dim cmdGruppoPerVerificaRegolatore As New OleDbCommand(StringaGruppoPerVerificaRegolatore, cnnEasy)
+                        cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@gruppo", Gruppo)
+                        cmdGruppoPerVerificaRegolatore.Parameters.AddWithValue("@componente", ComposizioneGruppo(i))
+                        Dim rdrGruppoPerVerificaRegolatore As OleDbDataReader = cmdGruppoPerVerificaRegolatore.ExecuteReader()
 
-                    If rdrGruppoPerVerificaRegolatore.HasRows = False Then
-                        Condizione = False
+                        If rdrGruppoPerVerificaRegolatore.HasRows = False Then
+                            Condizione = False
+                        End If
+                        rdrGruppoPerVerificaRegolatore.Close()
                     End If
-                    rdrGruppoPerVerificaRegolatore.Close()
-                End If
-            Next
+                Next
 
-            Regolatore = ""
-            ' This stays empty when the unit has no FR or REG, and the capacity lookups then run
-            ' with an empty component code.
-            If Condizione = True And Not IndiceRegolatore = 0 Then Regolatore = ComposizioneGruppo(IndiceRegolatore)
+                Regolatore = ""
+                ' This stays empty when the unit has no FR or REG, and the capacity lookups then run
+                ' with an empty component code.
+                If Condizione = True And Not IndiceRegolatore = 0 Then Regolatore = ComposizioneGruppo(IndiceRegolatore)
 
-            If Condizione = True Then
+                If Condizione = True Then
 
 
-                Flag2 = False
+                    Flag2 = False
 
-                'Estraggo le famiglie che soddisfano dal punto di vista delle pressione massima
-                StringaCercaFamiglie = "SELECT gruppo,ordine,famiglia from gruppi where gruppo=? group by gruppo,famiglia,ordine order by ordine,famiglia"
-                ' Here families are tried by ordine first, then by name. As before, the first
-                ' family and pipe that pass end the group.
-                Dim cmdCercaFamiglie As New OleDbCommand(StringaCercaFamiglie, cnnEasy)
-                cmdCercaFamiglie.Parameters.AddWithValue("@gruppo", Gruppo)
-                Dim rdrCercaFamiglie As OleDbDataReader = cmdCercaFamiglie.ExecuteReader()
+                    'Estraggo le famiglie che soddisfano dal punto di vista delle pressione massima
+                    StringaCercaFamiglie = "SELECT gruppo,ordine,famiglia from gruppi where gruppo=? group by gruppo,famiglia,ordine order by ordine,famiglia"
+                    ' Here families are tried by ordine first, then by name. As before, the first
+                    ' family and pipe that pass end the group.
+                    Dim cmdCercaFamiglie As New OleDbCommand(StringaCercaFamiglie, cnnEasy)
+                    cmdCercaFamiglie.Parameters.AddWithValue("@gruppo", Gruppo)
+                    Dim rdrCercaFamiglie As OleDbDataReader = cmdCercaFamiglie.ExecuteReader()
 
-                While rdrCercaFamiglie.Read() And Flag2 = False
-                    Famiglia = rdrCercaFamiglie("famiglia")
-                    Dim PressioneMaxFamiglia As Single = 0
+                    While rdrCercaFamiglie.Read() And Flag2 = False
+                        Famiglia = rdrCercaFamiglie("famiglia")
+                        Dim PressioneMaxFamiglia As Single = 0
 
-                    'Prendo la Pressione Massima per Famiglia
-                    Dim StringaPressioneMassimaFamiglia As String = "SELECT top 1 * from famiglie where famiglia=? and taglia=? order by maxpressione desc"
-                    Dim cmdPressioneMassimaFamiglia As New OleDbCommand(StringaPressioneMassimaFamiglia, cnnEasy)
-                    cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@famiglia", Gruppo)
-                    cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@taglia", Famiglia)
-                    Dim rdrPressioneMassimaFamiglia As OleDbDataReader = cmdPressioneMassimaFamiglia.ExecuteReader()
+                        'Prendo la Pressione Massima per Famiglia
+                        Dim StringaPressioneMassimaFamiglia As String = "SELECT top 1 * from famiglie where famiglia=? and taglia=? order by maxpressione desc"
+                        Dim cmdPressioneMassimaFamiglia As New OleDbCommand(StringaPressioneMassimaFamiglia, cnnEasy)
+                        cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@famiglia", Gruppo)
+                        cmdPressioneMassimaFamiglia.Parameters.AddWithValue("@taglia", Famiglia)
+                        Dim rdrPressioneMassimaFamiglia As OleDbDataReader = cmdPressioneMassimaFamiglia.ExecuteReader()
 
-                    While rdrPressioneMassimaFamiglia.Read()
-                        If rdrPressioneMassimaFamiglia("maxpressione") >= PressioneDiLinea Then PressioneMaxFamiglia = rdrPressioneMassimaFamiglia("Maxpressione")
-                    End While
-                    rdrPressioneMassimaFamiglia.Close()
+                        While rdrPressioneMassimaFamiglia.Read()
+                            If rdrPressioneMassimaFamiglia("maxpressione") >= PressioneDiLinea Then PressioneMaxFamiglia = rdrPressioneMassimaFamiglia("Maxpressione")
+                        End While
+                        rdrPressioneMassimaFamiglia.Close()
 
-                    If PressioneMaxFamiglia > 0 Then
-                        'Calcolo la Pressione Allineando le linee 
-                        CalcolaPressioneAnteRegolatore(PortataErogataGruppi, PressioneDiLinea + 1, Gruppo, Famiglia, PressioneAssolutaIngressoRegolatore, ErrorediCalcolo)
+                        If PressioneMaxFamiglia > 0 Then
+                            'Calcolo la Pressione Allineando le linee 
+                            CalcolaPressioneAnteRegolatore(PortataErogataGruppi, PressioneDiLinea + 1, Gruppo, Famiglia, PressioneAssolutaIngressoRegolatore, ErrorediCalcolo)
 
-                        If ErrorediCalcolo = False Then 'Prima verifica della linea 
+                            If ErrorediCalcolo = False Then 'Prima verifica della linea 
 
-                            'Cerco di scegliere il tubo più piccolo possibile.
-                            'Con Easy si allineano tutti i tubi al valore più grande possibile
-                            StringaruppoTubo = "SELECT * from gruppi_tubi where gruppo=? and famiglia=? order by tubo"
-                            Dim cmdGruppoTubo As New OleDbCommand(StringaruppoTubo, cnnEasy)
-                            cmdGruppoTubo.Parameters.AddWithValue("@gruppo", Gruppo)
-                            cmdGruppoTubo.Parameters.AddWithValue("@famiglia", Famiglia)
-                            Dim rdrGruppoTubo As OleDbDataReader = cmdGruppoTubo.ExecuteReader()
+                                'Cerco di scegliere il tubo più piccolo possibile.
+                                'Con Easy si allineano tutti i tubi al valore più grande possibile
+                                StringaruppoTubo = "SELECT * from gruppi_tubi where gruppo=? and famiglia=? order by tubo"
+                                Dim cmdGruppoTubo As New OleDbCommand(StringaruppoTubo, cnnEasy)
+                                cmdGruppoTubo.Parameters.AddWithValue("@gruppo", Gruppo)
+                                cmdGruppoTubo.Parameters.AddWithValue("@famiglia", Famiglia)
+                                Dim rdrGruppoTubo As OleDbDataReader = cmdGruppoTubo.ExecuteReader()
 
-                            While rdrGruppoTubo.Read() And Flag2 = False
-                                Diametrointerno = rdrGruppoTubo("tubo")
-                                'Calcolo la Pressione Utile in uscita dal regolatore 
-                                CalcolaPressioneUtileRegolatore(Gruppo, Famiglia, PortataErogataGruppi, PressioneAValle + 1, Diametrointerno, LunghezzaTubiGruppi, NumeroRaccordiGruppi, ErrorediCalcolo, PressioneRegolatore)
+                                While rdrGruppoTubo.Read() And Flag2 = False
+                                    Diametrointerno = rdrGruppoTubo("tubo")
+                                    'Calcolo la Pressione Utile in uscita dal regolatore 
+                                    CalcolaPressioneUtileRegolatore(Gruppo, Famiglia, PortataErogataGruppi, PressioneAValle + 1, Diametrointerno, LunghezzaTubiGruppi, NumeroRaccordiGruppi, ErrorediCalcolo, PressioneRegolatore)
 
-                                If ErrorediCalcolo = False Then 'Seconda verifica della linea 
+                                    If ErrorediCalcolo = False Then 'Seconda verifica della linea 
 
-                                    If VerificaPerditaDopoRegolatore(PressioneRegolatore, PressioneAValle) = True Then
-                                        ' The 0.5 bar table is tried first, and the 1 bar table
-                                        ' only when the first check fails. Either way the same
-                                        ' result is recorded.
-                                        If VerificaRegolatore05Bar(Gruppo, Famiglia, PressioneAssolutaIngressoRegolatore, PressioneRegolatore, PortataErogataGruppi, Regolatore) Then
-                                            Flag2 = True ' Verifica del Regolatore
-                                            Nrisultati += 1
-                                            ReDim Preserve GruppiRisultati(Nrisultati)
-                                            ReDim Preserve FamiglieRisultati(Nrisultati)
-                                            ReDim Preserve TubiRisultati(Nrisultati)
-
-                                            GruppiRisultati(Nrisultati) = Gruppo
-                                            FamiglieRisultati(Nrisultati) = Famiglia
-                                            TubiRisultati(Nrisultati) = Diametrointerno
-
-                                        Else
-                                            If VerificaRegolatore1Bar(Gruppo, Famiglia, PressioneAssolutaIngressoRegolatore, PressioneRegolatore, PortataErogataGruppi, Regolatore) Then
-                                                Flag2 = True 'Verifica del Regolatore
+                                        If VerificaPerditaDopoRegolatore(PressioneRegolatore, PressioneAValle) = True Then
+                                            ' The 0.5 bar table is tried first, and the 1 bar table
+                                            ' only when the first check fails. Either way the same
+                                            ' result is recorded.
+                                            If VerificaRegolatore05Bar(Gruppo, Famiglia, PressioneAssolutaIngressoRegolatore, PressioneRegolatore, PortataErogataGruppi, Regolatore) Then
+                                                Flag2 = True ' Verifica del Regolatore
                                                 Nrisultati += 1
                                                 ReDim Preserve GruppiRisultati(Nrisultati)
                                                 ReDim Preserve FamiglieRisultati(Nrisultati)
@@ -707,22 +695,34 @@ Public Class gruppiClasse1
                                                 GruppiRisultati(Nrisultati) = Gruppo
                                                 FamiglieRisultati(Nrisultati) = Famiglia
                                                 TubiRisultati(Nrisultati) = Diametrointerno
+
+                                            Else
+                                                If VerificaRegolatore1Bar(Gruppo, Famiglia, PressioneAssolutaIngressoRegolatore, PressioneRegolatore, PortataErogataGruppi, Regolatore) Then
+                                                    Flag2 = True 'Verifica del Regolatore
+                                                    Nrisultati += 1
+                                                    ReDim Preserve GruppiRisultati(Nrisultati)
+                                                    ReDim Preserve FamiglieRisultati(Nrisultati)
+                                                    ReDim Preserve TubiRisultati(Nrisultati)
+
+                                                    GruppiRisultati(Nrisultati) = Gruppo
+                                                    FamiglieRisultati(Nrisultati) = Famiglia
+                                                    TubiRisultati(Nrisultati) = Diametrointerno
+                                                End If
+
                                             End If
-
                                         End If
+
                                     End If
-
-                                End If
-                            End While
-                            rdrGruppoTubo.Close()
+                                End While
+                                rdrGruppoTubo.Close()
+                            End If
                         End If
-                    End If
-                End While
-                rdrCercaFamiglie.Close()
-            End If
-        End While
+                    End While
+                    rdrCercaFamiglie.Close()
+                End If
+            End While
 
-        rdrUnicoGruppo.Close()
+            rdrUnicoGruppo.Close()
 
         Finally
             cnnEasy.Close()
@@ -779,25 +779,25 @@ Public Class gruppiClasse1
         Try
 
 
-        'Riempe set di dati con sceta di tubo partendo dal piu piccolo
-        Dim sqlRisultati As String = "SELECT * from conduttanza order by id"
-        Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
-        Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
+            'Riempe set di dati con sceta di tubo partendo dal piu piccolo
+            Dim sqlRisultati As String = "SELECT * from conduttanza order by id"
+            Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
+            Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
 
-        While rdrRisultati.Read()
+            While rdrRisultati.Read()
 
-            ' Coefficients are loaded only on an exact match of the Single diameter. If several
-            ' rows match, the last row by id wins. If none match, c1, cmax and b stay 0.
-            If rdrRisultati("dinterno") = DiametroInterno Then
-                c1 = CylinderSizer.NtZD(rdrRisultati("c1metro"))
-                cmax = CylinderSizer.NtZD(rdrRisultati("cmax"))
-                b = CylinderSizer.NtZD(rdrRisultati("b"))
+                ' Coefficients are loaded only on an exact match of the Single diameter. If several
+                ' rows match, the last row by id wins. If none match, c1, cmax and b stay 0.
+                If rdrRisultati("dinterno") = DiametroInterno Then
+                    c1 = CylinderSizer.NtZD(rdrRisultati("c1metro"))
+                    cmax = CylinderSizer.NtZD(rdrRisultati("cmax"))
+                    b = CylinderSizer.NtZD(rdrRisultati("b"))
 
-            End If
+                End If
 
-        End While
+            End While
 
-        rdrRisultati.Close()
+            rdrRisultati.Close()
         Finally
             cnnEasy.Close()
         End Try
@@ -854,23 +854,23 @@ Public Class gruppiClasse1
         Try
 
 
-        'Riempe set di dati con sceta di tubo partendo dal piu piccolo
-        Dim sqlRisultati As String = "SELECT * from conduttanza order by id"
-        Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
-        Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
+            'Riempe set di dati con sceta di tubo partendo dal piu piccolo
+            Dim sqlRisultati As String = "SELECT * from conduttanza order by id"
+            Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
+            Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
 
-        While rdrRisultati.Read()
+            While rdrRisultati.Read()
 
-            If rdrRisultati("dinterno") = DiametroTubo Then
-                c1 = CylinderSizer.NtZD(rdrRisultati("c1metro"))
-                cmax = CylinderSizer.NtZD(rdrRisultati("cmax"))
-                b = CylinderSizer.NtZD(rdrRisultati("b"))
+                If rdrRisultati("dinterno") = DiametroTubo Then
+                    c1 = CylinderSizer.NtZD(rdrRisultati("c1metro"))
+                    cmax = CylinderSizer.NtZD(rdrRisultati("cmax"))
+                    b = CylinderSizer.NtZD(rdrRisultati("b"))
 
-            End If
+                End If
 
-        End While
+            End While
 
-        rdrRisultati.Close()
+            rdrRisultati.Close()
         Finally
             cnnEasy.Close()
         End Try
@@ -1014,24 +1014,24 @@ Public Class gruppiClasse1
         cnnEasy.Open()
         Try
 
-        Dim sqlRisultati As String = "SELECT * from gruppi where gruppo=? and famiglia=? and componente=?"
-        Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
-        cmdRisultati.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
-        cmdRisultati.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
-        cmdRisultati.Parameters.AddWithValue("@componente", If(Elemento, ""))
-        Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
+            Dim sqlRisultati As String = "SELECT * from gruppi where gruppo=? and famiglia=? and componente=?"
+            Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
+            cmdRisultati.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
+            cmdRisultati.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
+            cmdRisultati.Parameters.AddWithValue("@componente", If(Elemento, ""))
+            Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
 
-        'Estraggo la valvola Cv dello gruppo
-        ErroreNelCalcolo = True
-        ' The flag is preset to True and cleared by any matching row, so a missing component row
-        ' reports an error. With several rows, the coefficients of the last one are used.
-        While rdrRisultati.Read()
-            ErroreNelCalcolo = False
-            cValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valorec"))
-            aValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valoreb"))
-        End While
+            'Estraggo la valvola Cv dello gruppo
+            ErroreNelCalcolo = True
+            ' The flag is preset to True and cleared by any matching row, so a missing component row
+            ' reports an error. With several rows, the coefficients of the last one are used.
+            While rdrRisultati.Read()
+                ErroreNelCalcolo = False
+                cValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valorec"))
+                aValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valoreb"))
+            End While
 
-        rdrRisultati.Close()
+            rdrRisultati.Close()
         Finally
             cnnEasy.Close()
         End Try
@@ -1070,22 +1070,22 @@ Public Class gruppiClasse1
         cnnEasy.Open()
         Try
 
-        Dim sqlRisultati As String = "SELECT * from gruppi where gruppo=? and famiglia=? and componente=?"
-        Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
-        cmdRisultati.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
-        cmdRisultati.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
-        cmdRisultati.Parameters.AddWithValue("@componente", If(Elemento, ""))
-        Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
+            Dim sqlRisultati As String = "SELECT * from gruppi where gruppo=? and famiglia=? and componente=?"
+            Dim cmdRisultati As New OleDbCommand(sqlRisultati, cnnEasy)
+            cmdRisultati.Parameters.AddWithValue("@gruppo", If(Gruppo, ""))
+            cmdRisultati.Parameters.AddWithValue("@famiglia", If(Famiglia, ""))
+            cmdRisultati.Parameters.AddWithValue("@componente", If(Elemento, ""))
+            Dim rdrRisultati As OleDbDataReader = cmdRisultati.ExecuteReader()
 
-        'Estraggo la valvola Cv dello gruppo
-        ErroreNelCalcolo = True
-        While rdrRisultati.Read()
-            ErroreNelCalcolo = False
-            ValoreCValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valorec"))
-            ValoreBValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valoreb"))
-        End While
+            'Estraggo la valvola Cv dello gruppo
+            ErroreNelCalcolo = True
+            While rdrRisultati.Read()
+                ErroreNelCalcolo = False
+                ValoreCValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valorec"))
+                ValoreBValvolaAperta = CylinderSizer.NtZD(rdrRisultati("valoreb"))
+            End While
 
-        rdrRisultati.Close()
+            rdrRisultati.Close()
         Finally
             cnnEasy.Close()
         End Try
