@@ -10,7 +10,7 @@ Partial Public Class DefinizioneDati
     ''' Builds the sizing report as a PDF. It reads catalogue descriptions for up to three
     ''' valves and three cylinders and writes the input data in the units in use. It then reruns
     ''' the sizing in standard units and writes up to three solution tables: minimum bore, bore
-    ''' without cushioning and external cushioning. The file is closed and shown only when the
+    ''' without cushioning and external cushioning. The file is shown only when the
     ''' impact check passes, the calculated bore fits any bore the user fixed, and the energy
     ''' check succeeds. Every other path stops with a message and the report is not shown.
     ''' </summary>
@@ -374,6 +374,8 @@ Partial Public Class DefinizioneDati
                 CylinderSizer.AngoloALfa, CylinderSizer.Coefficientediattrito, CylinderSizer.Corsadilavoro, CylinderSizer.Tempoperunacorsa, Esito)
             If Not Esito Then
                 MsgBox(Traduci.DaiLingua(Traduci.Testo0063, "Non si trova nessuna soluzione aumentare il tempo T"))
+                doc.Close()
+                Flusso.Close()
             Else
                 ' These calls must stay in this order: acceleration force, total force,
                 ' minimum diameter, normalized diameter. Each reads the CylinderSizer field
@@ -388,6 +390,8 @@ Partial Public Class DefinizioneDati
                 ' normalized bore.
                 If CylinderSizer.AlesaggioCilindro <> 0 And CylinderSizer.NuovoDiametroNormalizzato > CylinderSizer.AlesaggioCilindro Then
                     MsgBox(Traduci.DaiLingua(Traduci.Testo9999, "ALesaggio cilindro scelto non sufficiente"))
+                    doc.Close()
+                    Flusso.Close()
                 Else
                     ' Recalculation on the normalized bore. The results go to the St fields
                     ' that section one prints.
@@ -400,10 +404,7 @@ Partial Public Class DefinizioneDati
                     CylinderSizer.ForzaRealeDiSpintaSt = ForzaReale
                     CylinderSizer.VelocitaMassimaPistoneSt = VelocitaMassimaPistone
                     CylinderSizer.Accelerazione = Accelerazione
-                    ' EnergiaCinetica is not refreshed by the recalculation just above. This
-                    ' check therefore reads the value CylinderSizer already holds. It is
-                    ' written from EnergiaCineticaMinoreDi only after the check, in the next
-                    ' recalculation.
+                    CylinderSizer.EnergiaCinetica = EnergiaCineticaMinoreDi
                     If CylinderSizer.RicalcoloEnergiaCinetica Then
                         CylinderSizer.VerificaEnergiaCineticaAssorbibilenew(CylinderSizer.EnergiaCinetica, CylinderSizer.NuovoDiametroNormalizzato, _
                             CylinderSizer.TipoRisultatoAmmortizzo, CylinderSizer.DiametroCilindroNoAmmortizzo, Esito)
@@ -411,9 +412,11 @@ Partial Public Class DefinizioneDati
                         CylinderSizer.VerificaEnergiaCineticaAssorbibile(CylinderSizer.EnergiaCinetica, CylinderSizer.NuovoDiametroNormalizzato, _
                             CylinderSizer.TipoRisultatoAmmortizzo, CylinderSizer.DiametroCilindroNoAmmortizzo, Esito)
                     End If
-                    ' Returning here skips doc.Close, so no report is shown for this case.
+                    ' Returning here closes the file but shows no report for this case.
                     If Not Esito Then
                         MsgBox(Traduci.DaiLingua(Traduci.Testo0063, "Non si trova nessuna soluzione aumentare il tempo T"))
+                        doc.Close()
+                        Flusso.Close()
                         Exit Sub
                     End If
                     ' An uncushioned alternative with the same bore as the main solution adds
@@ -425,8 +428,8 @@ Partial Public Class DefinizioneDati
                         CylinderSizer.DiametroCilindroNoAmmortizzo = 0
                         CylinderSizer.DiametroCilindroAmmortizzoEsterno = 0
                     End If
-                    ' Second recalculation after the energy check. This time EnergiaCinetica
-                    ' is stored as well.
+                    ' Second recalculation after the energy check, on the bore the check may
+                    ' have raised. EnergiaCinetica is stored again.
                     CylinderSizer.RicalcolaDatiDadiametroDefinito(CylinderSizer.NuovoDiametroNormalizzato, CylinderSizer.Pressionedialimentazione, _
                       CylinderSizer.ForzaEsterna, CylinderSizer.Massa, CylinderSizer.AngoloALfa, CylinderSizer.Coefficientediattrito, CylinderSizer.Corsadilavoro, _
                        CylinderSizer.Tempoperunacorsa, ForzaTeorica, ForzaReale, Accelerazione, _

@@ -330,6 +330,7 @@ Public Class GestFile
                 Case Is = UCase("Alesaggio definito")
                     Riga = MyStreamReader.ReadLine
                     Riga = Replace(Riga, ",", SeparatoreDecimale)
+                    Riga = Replace(Riga, ".", SeparatoreDecimale)
                     ' Int drops the fractional part of the bore: "32,50" is loaded as 32.
                     CylinderSizer.AlesaggioCilindro = (CSng(Int(Riga)))
 

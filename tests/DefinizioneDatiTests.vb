@@ -66,6 +66,48 @@ Public Class DefinizioneDatiTests
     End Sub
 
     ''' <summary>
+    ''' A report that a check stops (impact, kinetic energy, a fixed bore too small) is not shown,
+    ''' but its file is closed. The test answers the check's message.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaStampaFermataDaUnaVerificaChiudeIlFile()
+        Dim Rapporto As String = Path.Combine(Application.StartupPath, "chap0101.pdf")
+        Dim Messaggi As New Timer With {.Interval = 100}
+        AddHandler Messaggi.Tick, Sub()
+                                      For Each Messaggio As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                                          Messaggio.Close()
+                                      Next
+                                  End Sub
+        Dim StampaFermata = Sub()
+                                File.Delete(Rapporto)
+                                Forma.MenuItem6.PerformClick()
+                                Assert.EndsWith("%%EOF", File.ReadAllText(Rapporto).TrimEnd())
+                                Assert.Empty(Application.OpenForms.OfType(Of Vedi_pdf)())
+                            End Sub
+        For Each Visore As Vedi_pdf In Application.OpenForms.OfType(Of Vedi_pdf)().ToList()
+            Visore.Close()
+        Next
+        Dimensiona()
+        Messaggi.Start()
+        ' Impact: no mass over 500 mm in 0.5 s.
+        Forma.TextBox2.Text = "500"
+        Forma.TextBox10.Text = "0,5"
+        StampaFermata()
+        ' Kinetic energy: 100 kg over 500 mm in 0.05 s.
+        Forma.TextBox5.Text = "100"
+        Forma.TextBox10.Text = "0,05"
+        StampaFermata()
+        ' A fixed bore of 25 mm where 63 is needed: no mass over 500 mm in 1 s.
+        Forma.TextBox5.Text = "0"
+        Forma.TextBox10.Text = "1"
+        Forma.RadioButton5.Checked = True
+        Forma.ComboBox1.SelectedIndex = 5
+        StampaFermata()
+        Messaggi.Stop()
+        Forma.Close()
+    End Sub
+
+    ''' <summary>
     ''' "Salva applicazione" hands the chosen name to GestFile.ScriviProgetto and "Apri applicazione"
     ''' to ApriApplicazione; the file dialogs in between are left out.
     ''' </summary>
@@ -83,6 +125,18 @@ Public Class DefinizioneDatiTests
         Assert.True(Forma.RadioButton1.Checked)
         Assert.Equal(0.0F, CylinderSizer.AlesaggioCilindro)
         Forma.ApriApplicazione(Nome)
+        ' Saved with a decimal point, read again under a decimal comma: the same values.
+        Dim Cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
+        GestFile.ScriviProgetto(Nome)
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
+        CylinderSizer.SeparatoreDecimale = ","
+        Try
+            GestFile.LeggiProgetto(Nome)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Cultura
+            CylinderSizer.SeparatoreDecimale = Cultura.NumberFormat.NumberDecimalSeparator
+        End Try
         File.Delete(Nome)
         Assert.Equal("250", Forma.TextBox1.Text)
         Assert.Equal(5.5F, CylinderSizer.Pressionedialimentazione)
