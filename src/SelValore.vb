@@ -279,9 +279,9 @@ Public Class SelValore
                 'NASCONDE I VALORI NON COMPATIBILI CON I PARENT GIA' SCELTI
                 '----------------------------------------------------------
                 strQuery = " SELECT KLM2.ID_VALORE FROM KLM2  WHERE KLM2.ID_SERIE=" & dato.SERIE.ID
-                strQuery = strQuery & " AND KLM2.ID_ATTR=" & idparametro
-                strQuery = strQuery & " AND KLM2.ID_VALORE=" & idvalore
-                strQuery = strQuery & " AND KLM2.ID_ATTR_LINK=" & IDP
+                strQuery = strQuery & " AND KLM2.ID_ATTR=" & IDP
+                strQuery = strQuery & " AND KLM2.ID_ATTR_LINK=" & idparametro
+                strQuery = strQuery & " AND KLM2.ID_VALORE_LINK=" & idvalore
 
                 cmd = New OleDbCommand(strQuery, conn)
                 Dr = cmd.ExecuteReader()

@@ -227,6 +227,16 @@ Public Class SceltaComponentiTests
         Dim Lista As ListBox = Valori.Controls.Find("List", True)(0)
         Assert.Equal({"Thread 1/4"""}, Lista.Items.Cast(Of Object).Select(Function(x) CStr(x)))
         Valori.Close()
+
+        ' The other way round: the 1/2" thread chosen first rules out size 1.
+        Dato.SELEZIONE(1).IDPARAMETRO = 119
+        Dato.SELEZIONE(1).IDVALORE = 1192
+        Dato.GENERALE.IDparametro = 118
+        Valori = New SelValore(Dato)
+        Valori.Show()
+        Lista = Valori.Controls.Find("List", True)(0)
+        Assert.Equal({"Size Modulare 2"}, Lista.Items.Cast(Of Object).Select(Function(x) CStr(x)))
+        Valori.Close()
     End Sub
 
     ''' <summary>Mono scales the dialogs for its own default font; their buttons and list must stay in the window.</summary>
