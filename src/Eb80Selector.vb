@@ -431,11 +431,11 @@ Public Class Eb80Selector
                 PressioneMinima = 9999999
                 If rec("BH1_1.ID_ITEM") = 141 Or rec("BH1_1.ID_ITEM") = 182 Then
                     CodiceTABELLAPressione = rec("BH1_1.valore")
-                    ' Everything after ÷ is converted, so the remainder must be a plain number.
-                    ' Example: "2÷10" gives 10. Without a ÷ the row keeps 9999999 and passes.
+                    ' The first word after ÷ is converted, so it must be a plain number.
+                    ' Example: "2÷10 bar" gives 10. Without a ÷ the row keeps 9999999 and passes.
                     Pzt = InStr(CodiceTABELLAPressione, "÷")
                     If Pzt <> 0 Then
-                        PressioneMinima = CSng(Mid(CodiceTABELLAPressione, Pzt + 1))
+                        PressioneMinima = CSng(Split(Trim(Mid(CodiceTABELLAPressione, Pzt + 1)), " ")(0))
                     End If
                 End If
                 If PressioneMinima >= PressioneSel Then
@@ -1537,7 +1537,7 @@ Public Class Eb80Selector
 
                 Else
 
-                    If CSng(rec0(StrFamiglia2 & ".VALORE")) >= CDbl(Replace(CStr(CSng(PortataSel)), ",", ".")) Then
+                    If CSng(rec0(StrFamiglia2 & ".VALORE")) >= PortataSel Then
                         Portata_Maggiore_disponibile = True
                     End If
 
@@ -1560,7 +1560,7 @@ Public Class Eb80Selector
 
                         Else
 
-                            If CSng(rec0("BH1_1.valore")) >= CDbl(Replace(CStr(CSng(PressioneSel)), ",", ".")) Then
+                            If CSng(rec0("BH1_1.valore")) >= PressioneSel Then
                                 CodiceFamigliaTrovato = True
                             End If
 
@@ -1578,7 +1578,7 @@ Public Class Eb80Selector
                             CodiceTABELLAPressione = rec0("BH1_1.valore")
                             Pzt = InStr(CodiceTABELLAPressione, "÷")
                             If Pzt <> 0 Then
-                                PressioneMinima = CSng(Mid(CodiceTABELLAPressione, Pzt + 1))
+                                PressioneMinima = CSng(Split(Trim(Mid(CodiceTABELLAPressione, Pzt + 1)), " ")(0))
                             End If
                         End If
                         ' Ordinary rows keep 9999999 and pass. Range rows must have a lower bound
@@ -1644,7 +1644,7 @@ Public Class Eb80Selector
                                     End If
                                 Next Pzt
 
-                                If rec1("id_item") = DaiIndiceParametro("Pressione") Then
+                                If rec1("id_item") = DaiIndiceParametro("Pressione") And rec1("valore") <> "*" And rec1("valore") <> "<*>" Then
                                     Pressionev(NumeroValvole) = CSng(rec1("valore"))
                                 End If
 
@@ -1807,7 +1807,7 @@ Public Class Eb80Selector
                                 If rec1("VALORE") = "*" Or rec1("VALORE") = "<*>" Then
                                     CodiceFamigliaTrovatoEB80 = True
                                 Else
-                                    If CSng(Trim(Mid(rec1("VALORE"), 1, 4))) >= CDbl(Replace(CStr(CSng(PortataSel)), ",", ".")) Then
+                                    If Val(rec1("VALORE")) >= PortataSel Then
                                         CodiceFamigliaTrovatoEB80 = True
                                     End If
                                 End If
@@ -1845,7 +1845,7 @@ Public Class Eb80Selector
                                         If rec1("valore") = "*" Or rec1("valore") = "<*>" Then
                                             CodicePressione = True
                                         Else
-                                            If CSng(rec1("valore")) >= CDbl(Replace(CStr(CSng(PressioneSel)), ",", ".")) Then
+                                            If CSng(rec1("valore")) >= PressioneSel Then
                                                 CodicePressione = True
                                             End If
                                         End If
@@ -1859,7 +1859,7 @@ Public Class Eb80Selector
                                             If PosizioneSimbolo <> 0 Then
                                                 StringaPortataLetta = ""
 
-                                                For Conta = PosizioneSimbolo + 2 To Len(CodiceTABELLAPressione0)
+                                                For Conta = PosizioneSimbolo + 1 To Len(CodiceTABELLAPressione0)
 
                                                     If Not IsNumeric(Mid(CodiceTABELLAPressione0, Conta, 1)) And Mid(CodiceTABELLAPressione0, Conta, 1) <> " " Then
                                                         Exit For
@@ -1927,11 +1927,12 @@ Public Class Eb80Selector
                                                         ' separator character. DescrizioneTubo takes the
                                                         ' text from that separator on. Example: "650 Ø8"
                                                         ' gives "650" and " Ø8". If the Ø is the first
-                                                        ' character the length becomes -1, which Mid
-                                                        ' rejects.
-                                                        PortataTubo = Mid(ValoreTubo, 1, PosizioneSimbolo - 2)
-                                                        DescrizioneTubo = Mid(ValoreTubo, PosizioneSimbolo - 1)
+                                                        ' character there is no flow: "Ø8" gives "" and
+                                                        ' "Ø8".
+                                                        PortataTubo = Mid(ValoreTubo, 1, Math.Max(PosizioneSimbolo - 2, 0))
+                                                        DescrizioneTubo = Mid(ValoreTubo, Math.Max(PosizioneSimbolo - 1, 1))
                                                         PresenzaDiametroTubo = True
+                                                        TuboTrovato = False
                                                         StringaPortataLetta = ""
                                                         StringaPollici = ""
                                                         For Conta = PosizioneSimbolo + 1 To Len(ValoreTubo)
@@ -1977,9 +1978,10 @@ Public Class Eb80Selector
                                                         End If
                                                     End If
 
-                                                    ' TuboTrovato and PresenzaDiametroTubo are not reset
-                                                    ' for each row. A row without a Ø therefore inherits
-                                                    ' the result of the previous tube row. A valve is
+                                                    ' Only a row with a Ø sets TuboTrovato afresh, and
+                                                    ' PresenzaDiametroTubo is never cleared per row. A row
+                                                    ' without a Ø therefore inherits the result of the
+                                                    ' previous tube row. A valve is
                                                     ' offered when a tube is large enough, or when no Ø
                                                     ' value has been seen yet.
                                                     If ValvolaValida And (TuboTrovato Or Not PresenzaDiametroTubo) Then

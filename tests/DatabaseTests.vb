@@ -59,10 +59,22 @@ Public Class DatabaseTests
         Eb80Selector.EstraiValvoleDaRadiceFamiglia1EB80(ValveCatalog.CodiciValvole, ValveCatalog.NumeroValvole)
 
         ' Left out: the catalogue valves under 600 Nl/min (VE52M-M5, VE52M-18, VE32NC-18), the
-        ' EB 80 5/3 (350 Nl/min), the shut-off valve, and the 5/2 on its 6 mm tube.
-        Dim Trovate = Enumerable.Range(1, CInt(ValveCatalog.NumeroValvole)).Select(Function(i) ValveCatalog.CodiciValvole(i) & " " & ValveCatalog.PortataNominalev(i)).ToList()
-        Assert.Equal({"VE52M-14 1000", "VP52-14 1100", "EB80-52M 800", "EB80-32NC 700"}, Trovate)
+        ' EB 80 5/3 (350 Nl/min), the shut-off valve, and the 5/2 on its 6 mm tube, which follows
+        ' its 8 mm one.
+        Dim Trovate = Function() Enumerable.Range(1, CInt(ValveCatalog.NumeroValvole)).Select(Function(i) ValveCatalog.CodiciValvole(i) & " " & ValveCatalog.PortataNominalev(i)).ToList()
+        Assert.Equal({"VE52M-14 1000", "VP52-14 1100", "EB80-52M 800", "EB80-32NC 700"}, Trovate())
         Assert.Equal("Serie EB 80 Elettrovalvola 5/2 monostabile 24 V DC §800§ Ø8", ValveCatalog.DescrizioneValvolav(3))
+
+        ' A pressure with decimals under a decimal comma finds the same valves.
+        Dim Cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
+        Try
+            ValveCatalog.PressioneSel = 6.5F
+            Eb80Selector.EstraiValvoleDaRadiceFamiglia1EB80(ValveCatalog.CodiciValvole, ValveCatalog.NumeroValvole)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Cultura
+        End Try
+        Assert.Equal({"VE52M-14 1000", "VP52-14 1100", "EB80-52M 800", "EB80-32NC 700"}, Trovate())
     End Sub
 
 End Class
